@@ -25,7 +25,7 @@ Namespace Global.DAO
         <DispId(1610809382)> _
         Sub NewPassword(<[In](), MarshalAs(UnmanagedType.BStr)> ByVal bstrOld As [String], <[In](), MarshalAs(UnmanagedType.BStr)> ByVal bstrNew As [String])
         <DispId(1610809383)> _
-        Function OpenRecordset(<[In](), MarshalAs(UnmanagedType.BStr)> ByVal Name As [String], <[In](), [Optional](), MarshalAs(UnmanagedType.Struct)> ByVal [Type] As [Object], <[In](), [Optional](), MarshalAs(UnmanagedType.Struct)> ByVal Options As [Object], <[In](), [Optional](), MarshalAs(UnmanagedType.Struct)> ByVal LockEdit As [Object]) As <MarshalAs(UnmanagedType.Interface)> Recordset
+        Function OpenRecordset(<[In](), MarshalAs(UnmanagedType.BStr)> ByVal Name As [String], <[In](), [Optional](), MarshalAs(UnmanagedType.Struct)> ByVal [Type] As [Object], <[In](), [Optional](), MarshalAs(UnmanagedType.Struct)> Optional ByVal Options As [Object] = Nothing, <[In](), [Optional](), MarshalAs(UnmanagedType.Struct)> Optional ByVal LockEdit As [Object] = Nothing) As <MarshalAs(UnmanagedType.Interface)> Recordset
     End Interface
 
     ''' <summary>
