@@ -127,8 +127,9 @@ Namespace System.Windows.Forms.DataVisualization.Charting
                             Dim center As Single = plot.Left + slot * (category + 0.5F)
                             If area.AxisX.MajorGrid.Enabled Then g.DrawLine(xGridPen, center, plot.Top, center, plot.Bottom)
                             If category Mod tickEvery = 0 Then g.DrawLine(Pens.Black, center, plot.Bottom, center, plot.Bottom + 4)
-                            Dim labelPoint As DataPoint = areaSeries.Where(Function(s) s.Points.Count > category).Select(Function(s) s.Points(category)).First()
                             If category Mod labelEvery = 0 Then
+                                Dim index As Integer = category
+                                Dim labelPoint As DataPoint = areaSeries.First(Function(s) s.Points.Count > index).Points(index)
                                 g.DrawString(labelPoint.AxisLabel, xFont, textBrush, New RectangleF(center - slot / 2, plot.Bottom + 5, slot, xFont.Height + 4), centeredBelow)
                             End If
                         Next
