@@ -17,7 +17,7 @@ Public Class DatabaseMaintenanceService
 
             Dim jetEngine As New JRO.JetEngine()
             jetEngine.CompactDatabase(
-                BuildAccessConnectionString(AppConfiguration.DatabasePath, "918428"),
+                BuildAccessConnectionString(AppConfiguration.DatabasePath, AppConfiguration.AccessDatabasePassword),
                 "Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" & tempDatabasePath & ";Jet OLEDB:Encrypt Database=False")
 
             ' The original is deleted only after the compacted copy exists. If the move then

@@ -1,0 +1,17 @@
+CREATE TABLE Movies (movie_id TEXT(100) CONSTRAINT PK_Movies PRIMARY KEY, movie_name TEXT(200), category TEXT(50), stype TEXT(50), author TEXT(50), actor TEXT(50), rent_time TEXT(10), instore YESNO, Mikom TEXT(50), isbn TEXT(50), publish_date LONG, register_date DATETIME, takzir TEXT(255), illustrator TEXT(50), BarcodeImg OLEOBJECT);
+CREATE TABLE Customers (customer_id LONG CONSTRAINT PK_Customers PRIMARY KEY, fname TEXT(50), sname TEXT(50), id TEXT(20), street TEXT(50), town TEXT(50), email TEXT(50), phone TEXT(50), mobile TEXT(50), date_in DATETIME, end_date DATETIME, number_of_movies LONG, status TEXT(50), nizol LONG, class TEXT(20), [memo] MEMO, pay TEXT(20));
+CREATE TABLE Rents (customer_id LONG, movie_id TEXT(100), movie_name TEXT(200), date_rent DATETIME, date_return DATETIME, executed_by TEXT(50), returned_by TEXT(50));
+CREATE TABLE History (customer_id LONG, movie_id TEXT(100), movie_name TEXT(200), date_rent DATETIME, date_return DATETIME, executed_by TEXT(50), returned_by TEXT(50));
+CREATE TABLE Diley (customer_id LONG, movie_id TEXT(100), date_diley DATETIME, diley_day LONG);
+CREATE TABLE Orders (order_id COUNTER CONSTRAINT PK_Orders PRIMARY KEY, customer_id LONG, movie_id TEXT(100), date_order DATETIME);
+CREATE TABLE Snew (customer_id LONG);
+CREATE TABLE Users (user_id COUNTER CONSTRAINT PK_Users PRIMARY KEY, user_name TEXT(20), user_password TEXT(20), is_admin YESNO, add_books YESNO, edit_books YESNO, add_customers YESNO, edit_customers YESNO, rent_books YESNO, return_books YESNO);
+CREATE TABLE Store (store_name TEXT(50), address TEXT(50), phone TEXT(30), fax TEXT(30));
+CREATE TABLE SysOpt (rent_msg LONG, sBackUp LONG, AutoCodeForStu LONG, AutoCodeForBook LONG, DayNumber LONG, Pay CURRENCY, NumberOfStikers LONG);
+CREATE VIEW RentCount AS SELECT Movies.movie_id, Movies.movie_name, Count(Rents.movie_id) AS Total FROM Movies LEFT JOIN Rents ON Movies.movie_id = Rents.movie_id GROUP BY Movies.movie_id, Movies.movie_name;
+CREATE VIEW PINIQR AS SELECT Customers.*, Rents.movie_id, Rents.movie_name, Rents.date_rent, Rents.date_return, Rents.executed_by, Rents.returned_by, Movies.rent_time, Movies.BarcodeImg FROM (Customers INNER JOIN Rents ON Customers.customer_id = Rents.customer_id) INNER JOIN Movies ON Rents.movie_id = Movies.movie_id;
+CREATE VIEW Qr1 AS SELECT Rents.customer_id, Customers.sname & ' ' & Customers.fname AS fullname, Customers.sname, Customers.fname, Customers.class, Customers.id, Customers.phone, Customers.mobile, Rents.movie_id, Rents.movie_name, Rents.date_rent, Rents.date_return, Rents.executed_by, Movies.rent_time FROM Customers INNER JOIN (Rents INNER JOIN Movies ON Rents.movie_id = Movies.movie_id) ON Customers.customer_id = Rents.customer_id WHERE Rents.date_return IS NULL AND DateAdd('d', Val(Movies.rent_time & ''), Rents.date_rent) < Date();
+CREATE VIEW Qr3 AS SELECT Orders.order_id, Orders.customer_id, Orders.movie_id, Movies.movie_name, Orders.date_order FROM Orders INNER JOIN Movies ON Orders.movie_id = Movies.movie_id WHERE Movies.instore <> 0;
+CREATE VIEW Qr6 AS SELECT Rents.customer_id, Rents.movie_id, Rents.movie_name, Rents.date_rent FROM Rents WHERE Rents.date_rent >= Date() AND Rents.date_rent < DateAdd('d', 1, Date());
+CREATE VIEW Qr7 AS SELECT Rents.customer_id, Rents.movie_id, Rents.movie_name, Rents.date_return FROM Rents WHERE Rents.date_return >= Date() AND Rents.date_return < DateAdd('d', 1, Date());
+INSERT INTO SysOpt (rent_msg, sBackUp, AutoCodeForStu, AutoCodeForBook, DayNumber, Pay, NumberOfStikers) VALUES (0, 0, 0, 0, 0, 0, 1);
