@@ -357,7 +357,7 @@ Namespace Global.System.Data.OleDb
                             Return "strftime('%Y-%m', " & a(0) & ")"
                         Case "ww"
                             ' Week of the year, Sunday first, week 1 holding 1 January, not padded.
-                            Return "CAST(CAST(strftime('%U', " & a(0) & ") AS INTEGER) + (strftime('%w', " & a(0) & ", 'start of year') <> '0') AS TEXT)"
+                            Return "CAST((CAST(strftime('%j', " & a(0) & ") AS INTEGER) - 1 + CAST(strftime('%w', " & a(0) & ", 'start of year') AS INTEGER)) / 7 + 1 AS TEXT)"
                     End Select
                     Throw New NotSupportedException("Format " & a(1))
                 Case "MID"
