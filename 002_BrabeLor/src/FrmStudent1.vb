@@ -1137,7 +1137,6 @@ Public Class FrmStudent1
     Private Sub FrmStudent1_KeyDown(sender As Object, e As KeyEventArgs) Handles Me.KeyDown
         Try
             If DTGrid.Rows.Count = 0 Then Exit Sub
-            If Not AppServices.Authorization.RequireAdministrator() Then Exit Sub
 
             If e.Control AndAlso e.Shift AndAlso e.KeyCode = Keys.T Then
                 If Not AppServices.Authorization.RequireAdministrator() Then
