@@ -7,6 +7,7 @@ Imports System.Threading
 ''' same field would show, which is how the user sees that the grid and the database agree.
 ''' </summary>
 Public Class BooksPageTests
+    Implements IDisposable
 
     Public Sub New()
         TestDatabase.Reset()
@@ -16,6 +17,11 @@ Public Class BooksPageTests
             .CanAddBooks = True
             .CanEditBooks = True
         End With
+    End Sub
+
+    ''' <summary>The page is closed as MDI closes it, so no page is left to the finalizers.</summary>
+    Public Sub Dispose() Implements IDisposable.Dispose
+        BrabeLor.My.MyProject.Forms.MDI.CloseAllFrm()
     End Sub
 
     Private Shared Function NewBook(id As String, name As String, actor As String, Optional category As String = "ילדים") As BookDetails
