@@ -12,7 +12,7 @@ Public Class FrmLetter
 
     ''' <summary>
     ''' A student whose books all came back gets the message and no letter; the window then closes
-    ''' before it is shown.
+    ''' before it is shown (under Mono it shows for a moment).
     ''' </summary>
     Private Sub FrmLetter_Load(sender As Object, e As EventArgs) Handles MyBase.Load
         Try
