@@ -44,11 +44,11 @@ Public Class ReportPrintJobTests
                 students.BtnPrint.PerformClick()
                 Application.DoEvents()
 
-                Dim viewer = PrintForm.CrystalReportViewer1
-                Assert.True(PrintForm.Visible)
-                Assert.Contains("RptStudents", Texts(viewer))
-                Assert.Contains(ProductInformation.ReportFooter, Texts(viewer))
-                Assert.Equal({"1", "2"}, Column(Grid(viewer), "customer_id").OrderBy(Function(v) v))
+                Dim viewer = ReportView.PrintForm.CrystalReportViewer1
+                Assert.True(ReportView.PrintForm.Visible)
+                Assert.Contains("RptStudents", ReportView.Texts(viewer))
+                Assert.Contains(ProductInformation.ReportFooter, ReportView.Texts(viewer))
+                Assert.Equal({"1", "2"}, Column(ReportView.Grid(viewer), "customer_id").OrderBy(Function(v) v))
             End Using
         End Using
     End Sub
@@ -64,11 +64,11 @@ Public Class ReportPrintJobTests
                 students.ToolStripBooksNotReturn.PerformClick()
                 Application.DoEvents()
 
-                Dim viewer = PrintForm.CrystalReportViewer1
-                Assert.Contains("RptStudentRents", Texts(viewer))
-                Assert.Contains("כותרים שלא הוחזרו.", Texts(viewer))
-                Assert.Contains(ProductInformation.ReportFooter, Texts(viewer))
-                Assert.Equal({If(studentId = "1", "101", "102")}, Column(Grid(viewer), "movie_id"))
+                Dim viewer = ReportView.PrintForm.CrystalReportViewer1
+                Assert.Contains("RptStudentRents", ReportView.Texts(viewer))
+                Assert.Contains("כותרים שלא הוחזרו.", ReportView.Texts(viewer))
+                Assert.Contains(ProductInformation.ReportFooter, ReportView.Texts(viewer))
+                Assert.Equal({If(studentId = "1", "101", "102")}, Column(ReportView.Grid(viewer), "movie_id"))
             End Using
         End Using
     End Sub
@@ -84,11 +84,11 @@ Public Class ReportPrintJobTests
                 reports.BtnPrintReport.PerformClick()
                 Application.DoEvents()
 
-                Dim viewer = PrintForm.CrystalReportViewer1
+                Dim viewer = ReportView.PrintForm.CrystalReportViewer1
                 Assert.Empty(boxes.Texts)
-                Assert.Contains("RptDiley", Texts(viewer))
-                Assert.Contains(ProductInformation.ReportFooter, Texts(viewer))
-                Assert.Equal({"101"}, Column(Grid(viewer), "movie_id"))
+                Assert.Contains("RptDiley", ReportView.Texts(viewer))
+                Assert.Contains(ProductInformation.ReportFooter, ReportView.Texts(viewer))
+                Assert.Equal({"101"}, Column(ReportView.Grid(viewer), "movie_id"))
             End Using
         End Using
     End Sub
@@ -116,7 +116,7 @@ Public Class ReportPrintJobTests
         Dim shown As (Title As String, Movies As List(Of String), Texts As String)
         Using letter As New FrmLetter With {.Cus_Id = studentId, .StuName = studentName}
             AddHandler letter.Shown, Sub()
-                                         shown = (letter.Text, Column(Grid(letter.CrystalReportViewer1), "movie_id"), Texts(letter.CrystalReportViewer1))
+                                         shown = (letter.Text, Column(ReportView.Grid(letter.CrystalReportViewer1), "movie_id"), ReportView.Texts(letter.CrystalReportViewer1))
                                          letter.BeginInvoke(New MethodInvoker(AddressOf letter.Close))
                                      End Sub
             letter.ShowDialog()

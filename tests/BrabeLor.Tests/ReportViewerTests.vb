@@ -4,30 +4,30 @@ Imports CrystalDecisions.CrystalReports.Engine
 ''' What a report window shows of its report, read from the viewer's controls as a user sees them:
 ''' the labels' texts (name, text objects, parameter values) and the grid's rows.
 ''' </summary>
-Public Module ReportView
-    Public Function Texts(viewer As Control) As String
+Friend NotInheritable Class ReportView
+    Public Shared Function Texts(viewer As Control) As String
         Return String.Join(vbLf, viewer.Controls.OfType(Of Label)().Select(Function(l) l.Text))
     End Function
 
-    Public Function Grid(viewer As Control) As DataGridView
+    Public Shared Function Grid(viewer As Control) As DataGridView
         Return viewer.Controls.OfType(Of DataGridView)().Single()
     End Function
 
     ''' <summary>The program's default instance of FrmPrint, the one its print jobs use.</summary>
-    Public ReadOnly Property PrintForm As FrmPrint
+    Public Shared ReadOnly Property PrintForm As FrmPrint
         Get
             Return Global.BrabeLor.My.MyProject.Forms.FrmPrint
         End Get
     End Property
 
-    Public Function LoadReport(name As String, table As DataTable) As ReportDocument
+    Public Shared Function LoadReport(name As String, table As DataTable) As ReportDocument
         Dim report As New ReportDocument()
         report.Load(TestFolder.PathOf(name & ".rpt"))
         report.SetDataSource(table)
         report.SetParameterValue("MYPINI", ProductInformation.ReportFooter)
         Return report
     End Function
-End Module
+End Class
 
 Public Class ReportViewerTests
     ''' <summary>
@@ -41,27 +41,27 @@ Public Class ReportViewerTests
         table.Columns.Add("fname", GetType(String))
         table.Rows.Add(7, "דנה")
         table.Rows.Add(8, "יוסי")
-        Dim first = LoadReport("RptStudents", table)
-        Dim second = LoadReport("RptDiley", table.Clone())
+        Dim first = ReportView.LoadReport("RptStudents", table)
+        Dim second = ReportView.LoadReport("RptDiley", table.Clone())
         Dim disposed As New List(Of String)()
         AddHandler first.Disposed, Sub() disposed.Add("first")
         AddHandler second.Disposed, Sub() disposed.Add("second")
 
-        PrintForm.SetReport(first)
-        PrintForm.Show()
+        ReportView.PrintForm.SetReport(first)
+        ReportView.PrintForm.Show()
         Application.DoEvents()
-        Dim viewer = PrintForm.CrystalReportViewer1
-        Assert.Contains("RptStudents", Texts(viewer))
-        Assert.Contains(ProductInformation.ReportFooter, Texts(viewer))
-        Assert.Equal("יוסי", Grid(viewer).Rows(1).Cells("fname").Value)
+        Dim viewer = ReportView.PrintForm.CrystalReportViewer1
+        Assert.Contains("RptStudents", ReportView.Texts(viewer))
+        Assert.Contains(ProductInformation.ReportFooter, ReportView.Texts(viewer))
+        Assert.Equal("יוסי", ReportView.Grid(viewer).Rows(1).Cells("fname").Value)
 
-        PrintForm.SetReport(second)
+        ReportView.PrintForm.SetReport(second)
         Application.DoEvents()
-        Assert.Contains("RptDiley", Texts(viewer))
-        Assert.Equal(0, Grid(viewer).Rows.Count)
+        Assert.Contains("RptDiley", ReportView.Texts(viewer))
+        Assert.Equal(0, ReportView.Grid(viewer).Rows.Count)
         Assert.Equal({"first"}, disposed)
 
-        PrintForm.Close()
+        ReportView.PrintForm.Close()
         Assert.Equal({"first", "second"}, disposed)
     End Sub
 End Class
