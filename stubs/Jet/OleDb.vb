@@ -103,13 +103,12 @@ Namespace Global.System.Data.OleDb
         End Sub
     End Class
 
+    ''' <summary>A value bound by position; the name is not used, as with Jet's ? markers.</summary>
     Public Class OleDbParameter
-        Public Property ParameterName As String
         Public Property Value As Object
         Friend Property DeclaredType As OleDbType?
 
         Public Sub New(name As String, value As Object)
-            ParameterName = name
             Me.Value = value
         End Sub
 
@@ -145,14 +144,11 @@ Namespace Global.System.Data.OleDb
     Public Class OleDbCommand
         Implements IDisposable
 
-        Public Property CommandText As String
-        Public Property Connection As OleDbConnection
+        Friend ReadOnly CommandText As String
+        Friend ReadOnly Connection As OleDbConnection
+        ''' <summary>SQLite runs every statement of a connection inside its open transaction.</summary>
         Public Property Transaction As OleDbTransaction
         Public ReadOnly Property Parameters As New OleDbParameterCollection()
-
-        Public Sub New(commandText As String)
-            Me.CommandText = commandText
-        End Sub
 
         Public Sub New(commandText As String, connection As OleDbConnection)
             Me.CommandText = commandText
@@ -199,6 +195,7 @@ Namespace Global.System.Data.OleDb
             Return New OleDbDataReader(command, command.ExecuteReader())
         End Function
 
+        ''' <summary>Holds nothing to release: each execution makes and disposes its own SQLite command.</summary>
         Public Sub Dispose() Implements IDisposable.Dispose
         End Sub
     End Class
@@ -464,6 +461,7 @@ Namespace Global.System.Data.OleDb
             Return If(found.Count = 0, GetType(String), GetType(Object))
         End Function
 
+        ''' <summary>Holds nothing to release; Fill closes what it opened.</summary>
         Public Sub Dispose() Implements IDisposable.Dispose
         End Sub
     End Class
@@ -476,20 +474,14 @@ Namespace Global.System.Data.OleDb
             Me.ConnectionString = connectionString
         End Sub
 
-        Public Property DataSource As String
+        Public ReadOnly Property DataSource As String
             Get
                 Return JetDatabase.Setting(Me, "Data Source")
             End Get
-            Set(value As String)
-                Me("Data Source") = value
-            End Set
         End Property
 
         ''' <summary>OLE DB Services = -4 turns off pooling; SQLite connections are never pooled here.</summary>
-        Public Property OleDbServices As Integer
-            Get
-                Return CInt(JetDatabase.Setting(Me, "OLE DB Services"))
-            End Get
+        Public WriteOnly Property OleDbServices As Integer
             Set(value As Integer)
                 Me("OLE DB Services") = value
             End Set
