@@ -134,7 +134,9 @@ Namespace Global.System.Data.OleDb
         End Function
 
         ''' <summary>
-        ''' TOP n becomes LIMIT n. A query over a single view may name the view's base tables
+        ''' TOP n keeps the first n rows and, as Jet does, every row tied with the last of them in the
+        ''' ORDER BY (RANK over the same order; the reader hides the JetTopRank column); without an
+        ''' ORDER BY it is LIMIT n. A query over a single view may name the view's base tables
         ''' before a column (ORDER BY Rents.date_rent over PINIQR); Jet finds the column, so the
         ''' table name is dropped.
         ''' </summary>
@@ -168,8 +170,29 @@ Namespace Global.System.Data.OleDb
                 End If
             End If
 
-            Dim text As String = Expression(tokens, 0, tokens.Count)
-            Return If(limit Is Nothing, text, text & " LIMIT " & limit)
+            If limit Is Nothing Then Return Expression(tokens, 0, tokens.Count)
+            Dim orderIndex As Integer = LastIndexAtDepthZero(tokens, "ORDER")
+            If orderIndex < 0 Then Return Expression(tokens, 0, tokens.Count) & " LIMIT " & limit
+            Dim listEnd As Integer = tokens.FindIndex(Function(t) t.IsWord("FROM"))
+            Dim ranked As New List(Of Token)(tokens.GetRange(0, listEnd))
+            ranked.AddRange(Tokenize(", RANK() OVER ("))
+            ranked.AddRange(tokens.GetRange(orderIndex, tokens.Count - orderIndex))
+            ranked.AddRange(Tokenize(") AS " & TopRankColumn))
+            ranked.AddRange(tokens.GetRange(listEnd, orderIndex - listEnd))
+            Return "SELECT * FROM (" & Expression(ranked, 0, ranked.Count) & ") WHERE " & TopRankColumn & " <= " & limit & " ORDER BY " & TopRankColumn
+        End Function
+
+        Friend Const TopRankColumn As String = "JetTopRank"
+
+        Private Function LastIndexAtDepthZero(tokens As List(Of Token), word As String) As Integer
+            Dim depth As Integer = 0
+            Dim found As Integer = -1
+            For i As Integer = 0 To tokens.Count - 1
+                If tokens(i).IsSymbol("(") Then depth += 1
+                If tokens(i).IsSymbol(")") Then depth -= 1
+                If depth = 0 AndAlso tokens(i).IsWord(word) Then found = i
+            Next
+            Return found
         End Function
 
         ''' <summary>
@@ -360,6 +383,9 @@ Namespace Global.System.Data.OleDb
                             Return "CAST((CAST(strftime('%j', " & a(0) & ") AS INTEGER) - 1 + CAST(strftime('%w', " & a(0) & ", 'start of year') AS INTEGER)) / 7 + 1 AS TEXT)"
                     End Select
                     Throw New NotSupportedException("Format " & a(1))
+                Case "TRIM"
+                    ' Jet compares text without regard to case, trimmed or not.
+                    Return "(trim(" & a(0) & ") COLLATE NOCASE)"
                 Case "MID"
                     Return "substr(" & String.Join(", ", arguments) & ")"
                 Case "LEFT"

@@ -238,9 +238,11 @@ Namespace Global.System.Data.OleDb
             End Get
         End Property
 
+        ''' <summary>A TOP query's rank column (JetSql.TopRankColumn) is not one of the query's own.</summary>
         Public Overrides ReadOnly Property FieldCount As Integer
             Get
-                Return _reader.FieldCount
+                Dim count As Integer = _reader.FieldCount
+                Return If(count > 0 AndAlso _reader.GetName(count - 1) = JetSql.TopRankColumn, count - 1, count)
             End Get
         End Property
 

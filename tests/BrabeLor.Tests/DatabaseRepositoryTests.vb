@@ -187,4 +187,21 @@ Public Class DatabaseRepositoryTests
         Assert.Equal({"ספריית בית הספר", "14", "2.5", "3"}, {settings.StoreName, settings.DefaultRentDays.ToString(), settings.Payment.ToString(Globalization.CultureInfo.InvariantCulture), settings.StickerCopies.ToString()})
     End Sub
 
+    <Fact>
+    Public Sub TopFiveStudentsKeepsEveryStudentTiedWithTheFifth()
+        For id As Integer = 1 To 6
+            AddBook((1000 + id).ToString(), "ספר " & id.ToString(), "7")
+            AddStudent(id, "משפחה" & id.ToString(), "תלמיד")
+            AppServices.RentData.RentBooks(id, {(1000 + id).ToString()}, "מנהל", Date.Today)
+        Next
+        AppServices.RentData.ReturnBooks({New BookReturnRequest With {.BookId = "1001"}}, "מנהל", Date.Today)
+        AppServices.RentData.RentBooks(1, {"1001"}, "מנהל", Date.Today)
+
+        Dim top = AppServices.InfoData.GetTopStudents()
+
+        Assert.Equal(6, top.Count)
+        Assert.Equal("משפחה1 תלמיד", top(0).Label)
+        Assert.Equal(2, top(0).Value)
+    End Sub
+
 End Class
