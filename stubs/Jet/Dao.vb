@@ -91,7 +91,10 @@ Namespace Global.DAO
             End Get
         End Property
 
-        ''' <summary>Connect carries the password as ";pwd=…".</summary>
+        ''' <summary>
+        ''' Connect carries the password as ";pwd=…". Options (exclusive) and ReadOnly ask for
+        ''' locks SQLite takes by itself for each transaction, so they change nothing here.
+        ''' </summary>
         Public Function OpenDatabase(Name As String, Options As Object, [ReadOnly] As Object, Connect As Object) As Database Implements Workspace.OpenDatabase
             Dim password As String = String.Empty
             For Each part As String In Convert.ToString(Connect).Split(";"c)
