@@ -70,6 +70,12 @@ Public Module AppConfiguration
     Public ReadOnly InternetConnectionString As String =
         "Server=library-db.example;Database=library_books;Uid=YOUR_DB_USER;Pwd=YOUR_DB_PASSWORD;Charset=utf8mb4;"
 
+    ''' <summary>
+    ''' The update zip FrmCheckUpdate hands to AlretixUpdater; it lives on the maker's site, beside the
+    ''' update information that InternetConnectionString reads.
+    ''' </summary>
+    Public Const UpdateZipUrl As String = "http://www.softhouse.example/latest.zip"
+
 End Module
 
 Public Class CurrentUserSession
