@@ -5,7 +5,7 @@ set -euo pipefail
 source "$(dirname "$0")/scripts/common.sh"
 cd "$ROOT"
 
-packages=(mono-complete libmono-sqlite4.0-cil xvfb xauth mariadb-server fonts-liberation2 xdg-utils locales gcc)
+packages=(mono-complete libmono-sqlite4.0-cil xvfb xauth xdotool mariadb-server fonts-liberation2 xdg-utils locales gcc)
 missing=()
 for p in "${packages[@]}"; do dpkg -s "$p" >/dev/null 2>&1 || missing+=("$p"); done
 if [ ${#missing[@]} -gt 0 ]; then

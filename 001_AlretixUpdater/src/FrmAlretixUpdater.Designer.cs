@@ -211,7 +211,7 @@ namespace AlretixUpdater
                     {
                         string text = sourceFileName.Substring(this.extractFolder.Length).TrimStart(new char[]
                         {
-                        '\\'
+                        '\\', '/'
                         });
                         string destFileName = Path.Combine(this.targetFolder, text);
                         string directoryName = Path.GetDirectoryName(destFileName);
