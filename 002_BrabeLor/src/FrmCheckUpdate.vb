@@ -38,7 +38,7 @@ Public Class FrmCheckUpdate
             Dim newVersion As Version = Nothing
             If Not Version.TryParse(ProductInformation.ProductVersion, currentVersion) OrElse
                Not Version.TryParse(updateInfo.Version, newVersion) Then
-                LblStatus.Text = "לא ניתן לזהות את מספר הגרסה בשרת העדכונים."
+                LblStatus.Text = "לא ניתן להשוות את מספרי הגרסאות."
                 Return
             End If
 

@@ -31,15 +31,15 @@ End Module
 
 ''' <summary>
 ''' FrmCheckUpdate as MDI opens it (ShowDialog), against tbl_software on the servers stand-in. The
-''' installed version is BrabeLor's own: under the test runner Application.ProductVersion would be
-''' the runner's.
+''' installed version is what Application.ProductVersion gives in BrabeLor.exe, its informational
+''' version: under the test runner it would be the runner's.
 ''' </summary>
 Public Class UpdateTests
     Private Const Checking As String = "בודק אם קיימת גרסה חדשה..."
 
     Public Sub New()
         TestServers.Start()
-        GetType(ProductInformation).GetField("ProductVersion").SetValue(Nothing, GetType(MDI).Assembly.GetName().Version.ToString(3))
+        GetType(ProductInformation).GetField("ProductVersion").SetValue(Nothing, GetType(MDI).Assembly.GetCustomAttribute(Of AssemblyInformationalVersionAttribute)().InformationalVersion)
         TestServers.Sql("DELETE FROM library_books.tbl_software")
     End Sub
 
