@@ -63,8 +63,6 @@ Public Class FrmCheckUpdate
     ''' store name with spaces stays one argument.
     ''' </summary>
     Private Sub BtnUpdate_Click(sender As Object, e As EventArgs) Handles BtnUpdate.Click
-        If availableVersion Is Nothing Then Return
-
         Dim updaterPath As String = IO.Path.Combine(AppConfiguration.ApplicationDirectory, "AlretixUpdater.exe")
         Dim arguments As String = String.Join(" ", {AppConfiguration.UpdateZipUrl, ProductInformation.ProductVersion, availableVersion, AppServices.LibraryOptions.StoreName}.
                                                     Select(Function(value) """" & Convert.ToString(value) & """"))
@@ -76,7 +74,17 @@ Public Class FrmCheckUpdate
             Return
         End Try
 
-        Application.Exit()
+        ' Under Mono, Application.Exit inside this window's modal loop ends only that loop, and
+        ' BrabeLor would go on running with no window: the window closes first, and the exit runs
+        ' from a timer tick once the main loop is back.
+        Dim exitTimer As New System.Windows.Forms.Timer() With {.Interval = 1}
+        AddHandler exitTimer.Tick,
+            Sub()
+                exitTimer.Stop()
+                Application.Exit()
+            End Sub
+        Close()
+        exitTimer.Start()
     End Sub
 
     Private Sub BtnClose_Click(sender As Object, e As EventArgs) Handles BtnClose.Click
