@@ -102,6 +102,59 @@ Public Class UpdateTests
         Assert.False(seen.CanUpdate)
     End Sub
 
+    ''' <summary>
+    ''' The update button once the check has found a newer version: the updater beside the program
+    ''' (copied there from the build output) downloads the zip and logs the two versions and the
+    ''' store name it was given, and the program's windows close. The updater then waits on its success box,
+    ''' and the test ends it.
+    ''' </summary>
+    <Fact>
+    Public Sub UpdateHandsTheUpdaterItsFourArgumentsAndEndsTheProgram()
+        TestServers.Sql("INSERT INTO library_books.tbl_software (version, Messages, maintenance) VALUES ('1.2.0', '', 0)")
+        For Each file In {"AlretixUpdater.exe", "AlretixUpdater.exe.config"}
+            IO.File.Copy(Path.Combine(AppConfiguration.ApplicationDirectory, "..", file), TestFolder.PathOf(file), True)
+        Next
+        TestServers.Run("python3", "-c ""import zipfile; z = zipfile.ZipFile('/srv/alretix-updates/latest.zip', 'w'); z.writestr('BrabeLor.exe', 'new'); z.close()""")
+        Dim mark = Guid.NewGuid().ToString("N").Substring(0, 6)
+        AppServices.LibraryOptions.StoreName = "ספריית גפן " & mark
+        ' Application.Exit closes every open window; this one stands for MDI.
+        Dim mainWindow As New Form()
+        mainWindow.Show()
+        Try
+            Using form As New FrmCheckUpdate(), timer As New Timer() With {.Interval = 100}
+                Dim ticks = 0
+                AddHandler timer.Tick,
+                    Sub()
+                        ticks += 1
+                        If Not form.BtnUpdate.Enabled AndAlso ticks < 300 Then Return
+                        timer.Stop()
+                        If form.BtnUpdate.Enabled Then form.BtnUpdate.PerformClick() Else form.Close()
+                    End Sub
+                timer.Start()
+                form.ShowDialog()
+            End Using
+            Dim logged = ""
+            For i = 1 To 120
+                Application.DoEvents()
+                logged = TestServers.Sql("SELECT old_version, new_version, status FROM update_db.tbl_update_log WHERE store_name = 'ספריית גפן " & mark & "'")
+                If mainWindow.IsDisposed AndAlso logged <> "" Then Exit For
+                Threading.Thread.Sleep(250)
+            Next
+
+            Assert.True(mainWindow.IsDisposed, "BrabeLor did not end")
+            Assert.Equal("1.0.0" & vbTab & "1.2.0" & vbTab & "הצליח", logged)
+        Finally
+            mainWindow.Dispose()
+            For Each folder In Directory.GetDirectories("/proc")
+                Dim commandLine = Path.Combine(folder, "cmdline")
+                If IO.File.Exists(commandLine) AndAlso IO.File.ReadAllText(commandLine).Contains(mark) Then
+                    System.Diagnostics.Process.GetProcessById(CInt(Path.GetFileName(folder))).Kill()
+                End If
+            Next
+            Directory.Delete(TestFolder.PathOf("C:\Alretix"), True)
+        End Try
+    End Sub
+
     <Fact>
     Public Sub AnUnreachableServerIsReported()
         TestServers.Sql("INSERT INTO library_books.tbl_software (version, Messages, maintenance) VALUES ('1.2.0', '', 0)")
