@@ -39,7 +39,7 @@ Partial Class FrmHelpStu
         Me.Panel1.Dock = System.Windows.Forms.DockStyle.Fill
         Me.Panel1.Location = New System.Drawing.Point(0, 0)
         Me.Panel1.Name = "Panel1"
-        Me.Panel1.Size = New System.Drawing.Size(460, 250)
+        Me.Panel1.Size = New System.Drawing.Size(460, 215)
         Me.Panel1.TabIndex = 0
         '
         'LblActions
@@ -47,7 +47,7 @@ Partial Class FrmHelpStu
         Me.LblActions.Font = New System.Drawing.Font("Segoe UI", 9.75!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(177, Byte))
         Me.LblActions.Location = New System.Drawing.Point(160, 42)
         Me.LblActions.Name = "LblActions"
-        Me.LblActions.Size = New System.Drawing.Size(290, 200)
+        Me.LblActions.Size = New System.Drawing.Size(290, 165)
         Me.LblActions.TabIndex = 2
         Me.LblActions.Text = "חיפוש" & Global.Microsoft.VisualBasic.ChrW(13) & Global.Microsoft.VisualBasic.ChrW(10) & _
             "עריכת התלמיד" & Global.Microsoft.VisualBasic.ChrW(13) & Global.Microsoft.VisualBasic.ChrW(10) & _
@@ -65,7 +65,7 @@ Partial Class FrmHelpStu
         Me.LblKeys.Font = New System.Drawing.Font("Segoe UI", 9.75!, System.Drawing.FontStyle.Bold, System.Drawing.GraphicsUnit.Point, CType(177, Byte))
         Me.LblKeys.Location = New System.Drawing.Point(8, 42)
         Me.LblKeys.Name = "LblKeys"
-        Me.LblKeys.Size = New System.Drawing.Size(146, 200)
+        Me.LblKeys.Size = New System.Drawing.Size(146, 165)
         Me.LblKeys.TabIndex = 1
         Me.LblKeys.Text = "Enter (בתיבת החיפוש)" & Global.Microsoft.VisualBasic.ChrW(13) & Global.Microsoft.VisualBasic.ChrW(10) & _
             "לחיצה כפולה על תלמיד" & Global.Microsoft.VisualBasic.ChrW(13) & Global.Microsoft.VisualBasic.ChrW(10) & _
@@ -95,7 +95,7 @@ Partial Class FrmHelpStu
         '
         Me.AutoScaleDimensions = New System.Drawing.SizeF(6.0!, 13.0!)
         Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Font
-        Me.ClientSize = New System.Drawing.Size(460, 250)
+        Me.ClientSize = New System.Drawing.Size(460, 215)
         Me.ControlBox = False
         Me.Controls.Add(Me.Panel1)
         Me.FormBorderStyle = System.Windows.Forms.FormBorderStyle.None
