@@ -64,7 +64,7 @@ Partial Class FrmSearchBook
         Me.Label2.AutoSize = True
         Me.Label2.Font = New System.Drawing.Font("Segoe UI", 9.75!, System.Drawing.FontStyle.Bold, System.Drawing.GraphicsUnit.Point, CType(177, Byte))
         Me.Label2.ForeColor = System.Drawing.Color.White
-        Me.Label2.Location = New System.Drawing.Point(12, 14)
+        Me.Label2.Location = New System.Drawing.Point(500, 14)
         Me.Label2.Name = "Label2"
         Me.Label2.Size = New System.Drawing.Size(63, 17)
         Me.Label2.TabIndex = 0
@@ -76,7 +76,7 @@ Partial Class FrmSearchBook
         Me.CboSearch.Font = New System.Drawing.Font("Segoe UI", 12.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(177, Byte))
         Me.CboSearch.FormattingEnabled = True
         Me.CboSearch.Items.AddRange(New Object() {"קוד כותר", "שם הכותר"})
-        Me.CboSearch.Location = New System.Drawing.Point(90, 10)
+        Me.CboSearch.Location = New System.Drawing.Point(350, 10)
         Me.CboSearch.Name = "CboSearch"
         Me.CboSearch.Size = New System.Drawing.Size(140, 29)
         Me.CboSearch.TabIndex = 1
@@ -84,7 +84,7 @@ Partial Class FrmSearchBook
         'TxtSearch
         '
         Me.TxtSearch.Font = New System.Drawing.Font("Segoe UI", 12.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(177, Byte))
-        Me.TxtSearch.Location = New System.Drawing.Point(240, 10)
+        Me.TxtSearch.Location = New System.Drawing.Point(12, 10)
         Me.TxtSearch.MaxLength = 50
         Me.TxtSearch.Name = "TxtSearch"
         Me.TxtSearch.Size = New System.Drawing.Size(330, 29)
@@ -92,13 +92,13 @@ Partial Class FrmSearchBook
         '
         'Label3
         '
-        Me.Label3.AutoSize = True
         Me.Label3.Font = New System.Drawing.Font("Segoe UI", 9.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(177, Byte))
         Me.Label3.ForeColor = System.Drawing.Color.White
         Me.Label3.Location = New System.Drawing.Point(12, 50)
         Me.Label3.Name = "Label3"
-        Me.Label3.Size = New System.Drawing.Size(300, 15)
+        Me.Label3.Size = New System.Drawing.Size(560, 15)
         Me.Label3.TabIndex = 3
+        Me.Label3.TextAlign = System.Drawing.ContentAlignment.TopRight
         Me.Label3.Text = "מוצגים רק כותרים שמושאלים כעת. לחיצה כפולה או Enter בוחרת כותר."
         '
         'DTGrid
