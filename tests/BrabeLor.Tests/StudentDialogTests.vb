@@ -183,6 +183,14 @@ Public Class StudentDialogTests
         Assert.Equal("ו1", page.DgReports.Rows(0).Cells("כיתה").Value)
     End Sub
 
+    <Fact>
+    Public Sub EditOfAStudentNoLongerThere_SaysSoAndCloses()
+        Using dialog As New FrmAddEditStudents With {.StudentId = 99, .Edit_Student = 1}, boxes As New MessageBoxes()
+            dialog.ShowDialog()
+            Assert.Equal("תלמיד לא נמצא במערכת.", boxes.Last)
+        End Using
+    End Sub
+
     ''' <summary>Opened as the students page opens it with several rows selected ("עריכה").</summary>
     <Fact>
     Public Sub EditSeveral_ChangesOnlyTheFilledFieldsOfTheChosenStudents()
