@@ -3,6 +3,7 @@
 ''' return one or all titles from the loans grid.
 ''' </summary>
 Public Class PageRentTests
+    Inherits PageTestBase
 
     Private Function OpenRent() As FrmRent
         Return OpenPage(Of FrmRent)(Sub(m) m.btnRent.PerformClick())

@@ -3,6 +3,7 @@
 ''' the late-message switch.
 ''' </summary>
 Public Class PageReturnBooksTests
+    Inherits PageTestBase
 
     Private Function OpenReturn() As FrmReturnBooks
         Return OpenPage(Of FrmReturnBooks)(Sub(m) m.btnReturn.PerformClick())

@@ -6,13 +6,13 @@ Imports System.Reflection
 ''' program's own repositories, and the main window MDI with a page opened from it as a user
 ''' opens it.
 ''' </summary>
-Public Module PagePrep
+Public MustInherit Class PageTestBase
 
     ''' <summary>
     ''' A new database and an administrator signed in, as after FrmLogin. The program's default
     ''' options are read again, as MDI_Load does.
     ''' </summary>
-    Public Sub FreshStart(Optional admin As Boolean = True)
+    Protected Shared Sub FreshStart(Optional admin As Boolean = True)
         MDIHost.CloseAllFrm()
         TestDatabase.Reset()
         AppServices.DatabaseMigrations.ApplyPendingMigrations()
@@ -25,14 +25,14 @@ Public Module PagePrep
         AppServices.SettingsIni.Write("Settings", "RepeatRent", "False")
     End Sub
 
-    Public Sub SignIn(admin As Boolean, canRent As Boolean, canReturn As Boolean)
+    Protected Shared Sub SignIn(admin As Boolean, canRent As Boolean, canReturn As Boolean)
         AppServices.CurrentUser.SetCurrentUser(New UserDetails With {
             .UserId = 1, .UserName = "מנהלת", .Password = "1", .IsAdmin = admin,
             .CanAddBooks = admin, .CanEditBooks = admin, .CanAddStudents = admin,
             .CanEditStudents = admin, .CanRentBooks = canRent, .CanReturnBooks = canReturn})
     End Sub
 
-    Public Sub AddStudent(id As Integer, fname As String, sname As String,
+    Protected Shared Sub AddStudent(id As Integer, fname As String, sname As String,
                           Optional className As String = "ג2", Optional limit As Integer = 3,
                           Optional phone As String = "", Optional mobile As String = "",
                           Optional endDate As Date? = Nothing)
@@ -44,7 +44,7 @@ Public Module PagePrep
             .ClassName = className, .Payment = "0.00", .Memo = ""}))
     End Sub
 
-    Public Sub AddBook(id As String, name As String, Optional rentDays As Integer = 14)
+    Protected Shared Sub AddBook(id As String, name As String, Optional rentDays As Integer = 14)
         Assert.True(AppServices.BookData.Add(New BookDetails With {
             .BookId = id, .Name = name, .Category = "קריאה", .BookType = "ספר", .Author = "כתר",
             .Actor = "סופרת", .RentalDays = rentDays.ToString(), .IsInStore = True, .Location = "מדף 1",
@@ -52,12 +52,12 @@ Public Module PagePrep
     End Sub
 
     ''' <summary>A loan made <paramref name="daysAgo"/> days ago, through the program's lending call.</summary>
-    Public Sub Lend(studentId As Integer, bookId As String, Optional daysAgo As Integer = 0)
+    Protected Shared Sub Lend(studentId As Integer, bookId As String, Optional daysAgo As Integer = 0)
         AppServices.RentData.RentBooks(studentId, {bookId}, "מנהלת", Date.Today.AddDays(-daysAgo))
     End Sub
 
     ''' <summary>The main window, shown once; pages are opened in its Panel2 as the program does.</summary>
-    Public ReadOnly Property MDIHost As MDI
+    Protected Shared ReadOnly Property MDIHost As MDI
         Get
             If Not Global.BrabeLor.My.MyProject.Forms.MDI.Visible Then
                 Using New MessageBoxes()
@@ -70,12 +70,12 @@ Public Module PagePrep
     End Property
 
     ''' <summary>The page MDI's Panel2 holds now.</summary>
-    Public Function HostedPage() As Form
+    Protected Shared Function HostedPage() As Form
         Return MDIHost.Panel2.Controls.OfType(Of Form)().FirstOrDefault()
     End Function
 
     ''' <summary>Runs the page's own Load by opening it from the given MDI button or menu item.</summary>
-    Public Function OpenPage(Of T As Form)(opener As Action(Of MDI)) As T
+    Protected Shared Function OpenPage(Of T As Form)(opener As Action(Of MDI)) As T
         Dim host = MDIHost
         opener(host)
         Application.DoEvents()
@@ -83,7 +83,7 @@ Public Module PagePrep
     End Function
 
     ''' <summary>Lets posted work (Async Subs, BeginInvoke) finish, up to the given time.</summary>
-    Public Sub Pump(Optional milliseconds As Integer = 300, Optional until As Func(Of Boolean) = Nothing)
+    Protected Shared Sub Pump(Optional milliseconds As Integer = 300, Optional until As Func(Of Boolean) = Nothing)
         Dim stopAt = Date.Now.AddMilliseconds(milliseconds)
         Do
             Application.DoEvents()
@@ -93,109 +93,106 @@ Public Module PagePrep
     End Sub
 
     ''' <summary>Calls a form's private event handler, as its control's event would.</summary>
-    Public Sub Raise(target As Object, handler As String, e As EventArgs)
+    Protected Shared Sub Raise(target As Object, handler As String, e As EventArgs)
         target.GetType().GetMethod(handler, BindingFlags.Instance Or BindingFlags.NonPublic Or BindingFlags.Public).Invoke(target, {target, e})
     End Sub
 
     ''' <summary>A right-click on a grid row, as DataGridView raises it.</summary>
-    Public Function RightClick(row As Integer) As DataGridViewCellMouseEventArgs
+    Protected Shared Function RightClick(row As Integer) As DataGridViewCellMouseEventArgs
         Return New DataGridViewCellMouseEventArgs(0, row, 5, 5, New MouseEventArgs(MouseButtons.Right, 1, 5, 5, 0))
     End Function
 
-    Public Function Keys(keyData As System.Windows.Forms.Keys) As KeyEventArgs
-        Return New KeyEventArgs(keyData)
-    End Function
-End Module
 
-''' <summary>
-''' Acts on a modal window the code opens: once a visible form of type T is open, the action runs
-''' on it (from a WinForms timer, inside the window's own modal loop). The action closes it, or
-''' the code does.
-''' </summary>
-Public NotInheritable Class WhenShown(Of T As Form)
-    Implements IDisposable
+    ''' <summary>
+    ''' Acts on a modal window the code opens: once a visible form of type T is open, the action runs
+    ''' on it (from a WinForms timer, inside the window's own modal loop). The action closes it, or
+    ''' the code does.
+    ''' </summary>
+    Protected NotInheritable Class WhenShown(Of T As Form)
+        Implements IDisposable
 
-    Private ReadOnly _timer As New Timer() With {.Interval = 60}
-    Public Ran As Boolean
+        Private ReadOnly _timer As New Timer() With {.Interval = 60}
+        Public Ran As Boolean
 
-    Public Sub New(action As Action(Of T))
-        AddHandler _timer.Tick,
-            Sub()
-                Dim open = Application.OpenForms.OfType(Of T)().FirstOrDefault(Function(f) f.Visible)
-                If open Is Nothing Then Return
-                _timer.Stop()
-                Ran = True
-                action(open)
-            End Sub
-        _timer.Start()
-    End Sub
+        Public Sub New(action As Action(Of T))
+            AddHandler _timer.Tick,
+                Sub()
+                    Dim open = Application.OpenForms.OfType(Of T)().FirstOrDefault(Function(f) f.Visible)
+                    If open Is Nothing Then Return
+                    _timer.Stop()
+                    Ran = True
+                    action(open)
+                End Sub
+            _timer.Start()
+        End Sub
 
-    Public Sub Dispose() Implements IDisposable.Dispose
-        _timer.Stop()
-        _timer.Dispose()
-    End Sub
-End Class
+        Public Sub Dispose() Implements IDisposable.Dispose
+            _timer.Stop()
+            _timer.Dispose()
+        End Sub
+    End Class
 
-''' <summary>
-''' Answers the next Open or Save file dialog with a path, as a user typing it and pressing the
-''' dialog's button (Mono's FileDialog is a form of its own, reached through its DialogForm).
-''' </summary>
-Public NotInheritable Class FileDialogAnswer
-    Implements IDisposable
+    ''' <summary>
+    ''' Answers the next Open or Save file dialog with a path, as a user typing it and pressing the
+    ''' dialog's button (Mono's FileDialog is a form of its own, reached through its DialogForm).
+    ''' </summary>
+    Protected NotInheritable Class FileDialogAnswer
+        Implements IDisposable
 
-    Private ReadOnly _timer As New Timer() With {.Interval = 60}
+        Private ReadOnly _timer As New Timer() With {.Interval = 60}
 
-    Public Sub New(path As String)
-        AddHandler _timer.Tick,
-            Sub()
-                Dim dialogForm = Application.OpenForms.Cast(Of Form)().FirstOrDefault(Function(f) f.Visible AndAlso f.GetType().Name = "DialogForm")
-                If dialogForm Is Nothing Then Return
-                _timer.Stop()
-                Dim flags = BindingFlags.Instance Or BindingFlags.NonPublic
-                Dim dialog = DirectCast(dialogForm.GetType().GetField("owner", flags).GetValue(dialogForm), FileDialog)
-                DirectCast(GetType(FileDialog).GetField("fileNameComboBox", flags).GetValue(dialog), ComboBox).Text = path
-                GetType(FileDialog).GetMethod("OnClickOpenSaveButton", flags).Invoke(dialog, {Nothing, EventArgs.Empty})
-            End Sub
-        _timer.Start()
-    End Sub
+        Public Sub New(path As String)
+            AddHandler _timer.Tick,
+                Sub()
+                    Dim dialogForm = Application.OpenForms.Cast(Of Form)().FirstOrDefault(Function(f) f.Visible AndAlso f.GetType().Name = "DialogForm")
+                    If dialogForm Is Nothing Then Return
+                    _timer.Stop()
+                    Dim flags = BindingFlags.Instance Or BindingFlags.NonPublic
+                    Dim dialog = DirectCast(dialogForm.GetType().GetField("owner", flags).GetValue(dialogForm), FileDialog)
+                    DirectCast(GetType(FileDialog).GetField("fileNameComboBox", flags).GetValue(dialog), ComboBox).Text = path
+                    GetType(FileDialog).GetMethod("OnClickOpenSaveButton", flags).Invoke(dialog, {Nothing, EventArgs.Empty})
+                End Sub
+            _timer.Start()
+        End Sub
 
-    Public Sub Dispose() Implements IDisposable.Dispose
-        _timer.Stop()
-        _timer.Dispose()
-    End Sub
-End Class
+        Public Sub Dispose() Implements IDisposable.Dispose
+            _timer.Stop()
+            _timer.Dispose()
+        End Sub
+    End Class
 
-''' <summary>
-''' Records what the program hands to the system: Mono's Process.Start of a file or URL runs
-''' xdg-open from PATH, so a recording xdg-open is put first in PATH for the test's time.
-''' </summary>
-Public NotInheritable Class HandedToSystem
-    Implements IDisposable
+    ''' <summary>
+    ''' Records what the program hands to the system: Mono's Process.Start of a file or URL runs
+    ''' xdg-open from PATH, so a recording xdg-open is put first in PATH for the test's time.
+    ''' </summary>
+    Protected NotInheritable Class HandedToSystem
+        Implements IDisposable
 
-    Private ReadOnly _folder As String = Path.Combine(Path.GetTempPath(), "handed-" & Guid.NewGuid().ToString("N"))
-    Private ReadOnly _oldPath As String = Environment.GetEnvironmentVariable("PATH")
-    Private ReadOnly _log As String
+        Private ReadOnly _folder As String = Path.Combine(Path.GetTempPath(), "handed-" & Guid.NewGuid().ToString("N"))
+        Private ReadOnly _oldPath As String = Environment.GetEnvironmentVariable("PATH")
+        Private ReadOnly _log As String
 
-    Public Sub New()
-        Directory.CreateDirectory(_folder)
-        _log = Path.Combine(_folder, "log")
-        Dim script = Path.Combine(_folder, "xdg-open")
-        File.WriteAllText(script, "#!/bin/sh" & vbLf & "printf '%s\n' ""$@"" >> '" & _log & "'" & vbLf)
-        Process.Start("chmod", "755 " & script).WaitForExit()
-        Environment.SetEnvironmentVariable("PATH", _folder & ":" & _oldPath)
-    End Sub
+        Public Sub New()
+            Directory.CreateDirectory(_folder)
+            _log = Path.Combine(_folder, "log")
+            Dim script = Path.Combine(_folder, "xdg-open")
+            File.WriteAllText(script, "#!/bin/sh" & vbLf & "printf '%s\n' ""$@"" >> '" & _log & "'" & vbLf)
+            Process.Start("chmod", "755 " & script).WaitForExit()
+            Environment.SetEnvironmentVariable("PATH", _folder & ":" & _oldPath)
+        End Sub
 
-    ''' <summary>The arguments handed over so far (waits briefly for the started process).</summary>
-    Public Function Items() As List(Of String)
-        Pump(3000, Function() File.Exists(_log))
-        Return If(File.Exists(_log), File.ReadAllLines(_log).ToList(), New List(Of String)())
-    End Function
+        ''' <summary>The arguments handed over so far (waits briefly for the started process).</summary>
+        Public Function Items() As List(Of String)
+            Pump(3000, Function() File.Exists(_log))
+            Return If(File.Exists(_log), File.ReadAllLines(_log).ToList(), New List(Of String)())
+        End Function
 
-    Public Sub Dispose() Implements IDisposable.Dispose
-        Environment.SetEnvironmentVariable("PATH", _oldPath)
-        Try
-            Directory.Delete(_folder, True)
-        Catch
-        End Try
-    End Sub
+        Public Sub Dispose() Implements IDisposable.Dispose
+            Environment.SetEnvironmentVariable("PATH", _oldPath)
+            Try
+                Directory.Delete(_folder, True)
+            Catch
+            End Try
+        End Sub
+    End Class
 End Class
