@@ -98,9 +98,6 @@ Public Class FrmStudent1
             searchFields.Rows.Add("memo", "הערות")
 
             With Cbo.ComboBox
-                ' Under Mono a combo hosted in a ToolStrip gets no BindingContext of its own, and
-                ' without one the DataSource fills no items; it takes the form's.
-                .BindingContext = Me.BindingContext
                 .DataSource = searchFields
                 .DisplayMember = "Display"
                 .ValueMember = "Field"

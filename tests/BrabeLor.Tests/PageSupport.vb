@@ -7,6 +7,12 @@ Imports System.Reflection
 ''' opens it.
 ''' </summary>
 Public MustInherit Class PageTestBase
+    Implements IDisposable
+
+    ''' <summary>Each test ends as a user leaves a page: MDI closes and disposes it.</summary>
+    Public Sub Dispose() Implements IDisposable.Dispose
+        MDIHost.CloseAllFrm()
+    End Sub
 
     ''' <summary>
     ''' A new database and an administrator signed in, as after FrmLogin. The program's default
