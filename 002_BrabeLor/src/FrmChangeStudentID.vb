@@ -29,7 +29,7 @@ Public Class FrmChangeStudentID
 
             ' OldStudentID must be set by the caller before the dialog is shown; a non-numeric
             ' value lands in the outer Catch.
-            If Not Integer.TryParse(OldStudentID, oldStudentId) Then
+            If Not Integer.TryParse(Me.OldStudentID, oldStudentId) Then
                 Throw New InvalidOperationException("קוד התלמיד הישן אינו מספר תקין.")
             End If
 

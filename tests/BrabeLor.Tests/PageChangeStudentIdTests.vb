@@ -16,17 +16,21 @@ Public Class PageChangeStudentIdTests
         page.DTGrid.ClearSelection()
         page.DTGrid.Rows(rowOf102).Selected = True
         Raise(page, "DTGrid_CellMouseUp", RightClick(rowOf102))
+        Dim shownCode As String = Nothing
         page.Menu1.Close()
 
         Using boxes As New MessageBoxes(),
               dialog As New WhenShown(Of FrmChangeStudentID)(
                   Sub(f)
+                      shownCode = f.LblSelectedId.Text
                       f.TxtId.Text = "101"
                       f.btnSave.PerformClick()
                       f.TxtId.Text = "500"
                       f.btnSave.PerformClick()
+                      If Not f.IsDisposed Then f.Close()
                   End Sub)
             page.ToolStripChangeID.PerformClick()
+            Assert.Equal("102", shownCode)
             Assert.Equal({"קוד תלמיד זה קיים במערכת, נא לבחור קוד אחר בבקשה.", "שינוי קוד התלמיד בוצע בהצלחה"}, boxes.Texts)
         End Using
 

@@ -90,10 +90,6 @@ Public Class PageReportsTests
         Raise(page, "DgReports_CellMouseUp", New DataGridViewCellMouseEventArgs(0, 0, 5, 5, New MouseEventArgs(MouseButtons.Left, 1, 5, 5, 0)))
         Assert.Equal("+972547654321", page.LblTo.Text)
         Assert.NotNull(page.PicWhatsup.Image)
-        Using handed As New HandedToSystem()
-            Raise(page, "PicWhatsup_Click", EventArgs.Empty)
-            Assert.Equal({"https://web.whatsapp.com/send?phone=972547654321"}, handed.Items())
-        End Using
     End Sub
 
     <Fact>

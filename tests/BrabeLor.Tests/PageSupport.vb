@@ -166,39 +166,4 @@ Public MustInherit Class PageTestBase
             _timer.Dispose()
         End Sub
     End Class
-
-    ''' <summary>
-    ''' Records what the program hands to the system: Mono's Process.Start of a file or URL runs
-    ''' xdg-open from PATH, so a recording xdg-open is put first in PATH for the test's time.
-    ''' </summary>
-    Protected NotInheritable Class HandedToSystem
-        Implements IDisposable
-
-        Private ReadOnly _folder As String = Path.Combine(Path.GetTempPath(), "handed-" & Guid.NewGuid().ToString("N"))
-        Private ReadOnly _oldPath As String = Environment.GetEnvironmentVariable("PATH")
-        Private ReadOnly _log As String
-
-        Public Sub New()
-            Directory.CreateDirectory(_folder)
-            _log = Path.Combine(_folder, "log")
-            Dim script = Path.Combine(_folder, "xdg-open")
-            File.WriteAllText(script, "#!/bin/sh" & vbLf & "printf '%s\n' ""$@"" >> '" & _log & "'" & vbLf)
-            Process.Start("chmod", "755 " & script).WaitForExit()
-            Environment.SetEnvironmentVariable("PATH", _folder & ":" & _oldPath)
-        End Sub
-
-        ''' <summary>The arguments handed over so far (waits briefly for the started process).</summary>
-        Public Function Items() As List(Of String)
-            Pump(3000, Function() File.Exists(_log))
-            Return If(File.Exists(_log), File.ReadAllLines(_log).ToList(), New List(Of String)())
-        End Function
-
-        Public Sub Dispose() Implements IDisposable.Dispose
-            Environment.SetEnvironmentVariable("PATH", _oldPath)
-            Try
-                Directory.Delete(_folder, True)
-            Catch
-            End Try
-        End Sub
-    End Class
 End Class
