@@ -33,7 +33,7 @@ Public MustInherit Class PageTestBase
 
     Protected Shared Sub SignIn(admin As Boolean, canRent As Boolean, canReturn As Boolean)
         AppServices.CurrentUser.SetCurrentUser(New UserDetails With {
-            .UserId = 1, .UserName = "מנהלת", .Password = "1", .IsAdmin = admin,
+            .UserId = 0, .UserName = "מנהלת", .Password = "1", .IsAdmin = admin,
             .CanAddBooks = admin, .CanEditBooks = admin, .CanAddStudents = admin,
             .CanEditStudents = admin, .CanRentBooks = canRent, .CanReturnBooks = canReturn})
     End Sub
@@ -118,6 +118,7 @@ Public MustInherit Class PageTestBase
         Implements IDisposable
 
         Private ReadOnly _timer As New Timer() With {.Interval = 60}
+        Private _shown As T
         Public Ran As Boolean
 
         Public Sub New(action As Action(Of T))
@@ -127,6 +128,7 @@ Public MustInherit Class PageTestBase
                     If open Is Nothing Then Return
                     _timer.Stop()
                     Ran = True
+                    _shown = open
                     action(open)
                 End Sub
             _timer.Start()
@@ -135,6 +137,9 @@ Public MustInherit Class PageTestBase
         Public Sub Dispose() Implements IDisposable.Dispose
             _timer.Stop()
             _timer.Dispose()
+            ' The code closes the dialogs it shows but does not always dispose them; a Form left to
+            ' Mono's finalizer can throw on the finalizer thread and end the run.
+            If _shown IsNot Nothing AndAlso Not _shown.IsDisposed Then _shown.Dispose()
         End Sub
     End Class
 
