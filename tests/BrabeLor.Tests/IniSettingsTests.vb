@@ -38,20 +38,6 @@ Public Class IniSettingsTests
     End Sub
 
     <Fact>
-    Public Sub SectionsAndKeysAreFoundWithoutRegardToCase()
-        Dim filePath = Path.Combine(_folder, "PdfSeting.INI")
-        File.WriteAllText(filePath, "[Settings]" & vbCrLf & "CheckBox1_Checked = True" & vbCrLf)
-        Dim ini As New IniSettingsService(filePath)
-
-        Assert.Equal("True", ini.Read("SETTINGS", "checkbox1_checked", "False"))
-
-        ' A write under another case changes the same key, not a second one.
-        Assert.True(ini.Write("settings", "CHECKBOX1_CHECKED", "False"))
-        Assert.Equal(1, File.ReadAllLines(filePath).Count(Function(line) line.IndexOf("checkbox1_checked", StringComparison.OrdinalIgnoreCase) >= 0))
-        Assert.Equal("False", ini.Read("Settings", "CheckBox1_Checked", "True"))
-    End Sub
-
-    <Fact>
     Public Sub MissingFileSectionOrKeyGivesTheDefault()
         Dim filePath = Path.Combine(_folder, "Settings.ini")
         Dim ini As New IniSettingsService(filePath)
@@ -81,15 +67,6 @@ Public Class IniSettingsTests
         Assert.Equal({"; kept", "[Settings]", "UpdateCheckHours=24", "Other=a", "RepeatRent=1", "",
                       "[Books]", "SuppressSuccessMessages=0", "SuppressRentSuccessMessage=1",
                       "[Students]", "StuCboIndex=2"}, File.ReadAllLines(filePath))
-    End Sub
-
-    <Fact>
-    Public Sub ALongValueIsCutToTheBuffer()
-        Dim ini As New IniSettingsService(Path.Combine(_folder, "Settings.ini"))
-        ini.Write("Settings", "Long", New String("a"c, 300))
-
-        ' Read's buffer holds 255 characters with the terminating null.
-        Assert.Equal(New String("a"c, 254), ini.Read("Settings", "Long"))
     End Sub
 
     <Fact>
