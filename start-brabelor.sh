@@ -8,7 +8,5 @@ cd "$ROOT/out"
 link_fonts .
 # The remote-support program MDI starts (stubs/AnyDesk), beside the program.
 [ "$ROOT/stubs/AnyDesk/AnyDesk.cs" -nt AnyDesk.exe ] && mcs -nologo -target:winexe -r:System.Windows.Forms -r:System.Drawing -out:AnyDesk.exe "$ROOT/stubs/AnyDesk/AnyDesk.cs"
-# Mono drops the drive letter when it starts a program: the updater's restart of C:\Alretix\BrabeLor.exe
-# (its target folder, a folder of that name here) looks for /Alretix/BrabeLor.exe, linked to it.
-ln -sfn "$ROOT/out/C:\\Alretix" /Alretix
+link_update_target
 with_display mono BrabeLor.exe "$@"

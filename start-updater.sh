@@ -6,7 +6,5 @@ set -euo pipefail
 source "$(dirname "$0")/scripts/common.sh"
 cd "$ROOT/out"
 [ -x "$ROOT/stubs/servers/start.sh" ] && "$ROOT/stubs/servers/start.sh"
-# Mono drops the drive letter when it starts a program: the updater's restart of C:\Alretix\BrabeLor.exe
-# (its target folder, a folder of that name here) looks for /Alretix/BrabeLor.exe, linked to it.
-ln -sfn "$ROOT/out/C:\\Alretix" /Alretix
+link_update_target
 with_display mono AlretixUpdater.exe "$@"

@@ -12,5 +12,11 @@ link_fonts() {
 
 # Runs a command under Xvfb only when no display is set.
 with_display() {
-  if [ -n "${DISPLAY:-}" ]; then "$@"; else xvfb-run -a -s "-screen 0 1280x1024x24" "$@"; fi
+  if [ -n "${DISPLAY:-}" ]; then "$@"; else xvfb-run -a -s "-screen 0 1600x1200x24" "$@"; fi
+}
+
+# Mono drops the drive letter when it starts a program: the updater's restart of C:\Alretix\BrabeLor.exe
+# (its target folder, a folder of that name here) looks for /Alretix/BrabeLor.exe, linked to it.
+link_update_target() {
+  ln -sfn "$ROOT/out/C:\\Alretix" /Alretix
 }

@@ -74,6 +74,8 @@ Public Class FrmStudent1
     Private Sub FrmStudents_Load(sender As Object, e As EventArgs) Handles Me.Load
         Try
             UiHelpers.EnableDoubleBuffering(Me.DTGrid)
+            ' Under Mono the tool strip lays the search field out at width 0 (see FrmBooks1).
+            TxtSearch.TextBox.MinimumSize = New Size(130, 0)
             ConfigureSelectionCountPopup()
             Cursor = Cursors.WaitCursor
             ' Field is the database column passed to SearchStudents; Display is the text shown.
