@@ -175,4 +175,18 @@ Public Class PageSettingsTests
         Assert.False(File.Exists(stored))
         Assert.Null(page.PicLogo.Image)
     End Sub
+
+    ''' <summary>
+    ''' The Crystal runtime installer is handed over from the program's folder; it is not shipped
+    ''' here, so the button ends in its own error box rather than in an exception.
+    ''' </summary>
+    <Fact>
+    Public Sub CrystalInstallerButtonReportsAMissingInstaller()
+        FreshStart()
+        Dim page = OpenSettings(Function(p) p.TabPage3)
+        Using boxes As New MessageBoxes()
+            page.btnInstallCrystalReport.PerformClick()
+            Assert.StartsWith("שגיאה בהפעלת הקובץ מחולל הדוחות", boxes.Last)
+        End Using
+    End Sub
 End Class
