@@ -32,18 +32,27 @@ namespace AlretixUpdater.Tests
             MakeUpdateZip(work);
             string store = "ספריית בדיקה " + Guid.NewGuid().ToString("N").Substring(0, 6);
 
-            using (var updater = StartUpdater(work, ZipUrl + " 1.0.0 1.1.0 \"" + store + "\""))
+            try
             {
-                WaitForWindow("AlretixUpdater");
-                Run("xdotool", "search --name ^OK$ mousemove --window %1 5 5 click 1");
-                Assert.True(updater.WaitForExit(30000), "the updater did not end after the install");
-            }
+                using (var updater = StartUpdater(work, ZipUrl + " 1.0.0 1.1.0 \"" + store + "\""))
+                {
+                    WaitForWindow("AlretixUpdater");
+                    Run("xdotool", "search --name ^OK$ mousemove --window %1 5 5 click 1");
+                    Assert.True(updater.WaitForExit(30000), "the updater did not end after the install");
+                }
 
-            Assert.Equal("new program", File.ReadAllText(Path.Combine(target, "BrabeLor.exe.txt")));
-            Assert.Equal("תיקייה", File.ReadAllText(Path.Combine(target, "lang", "he.txt")));
-            Assert.False(File.Exists(Path.Combine(target, "AlretixUpdater.exe")), "the updater must not copy itself");
-            Assert.Equal("1.0.0\t1.1.0\tהצליח", Sql("SELECT old_version, new_version, status FROM update_db.tbl_update_log WHERE store_name = '" + store + "'"));
-            WaitFor(() => File.Exists(Path.Combine(target, "started.txt")), "the new BrabeLor.exe was not started");
+                Assert.Equal("new program", File.ReadAllText(Path.Combine(target, "BrabeLor.exe.txt")));
+                Assert.Equal("תיקייה", File.ReadAllText(Path.Combine(target, "lang", "he.txt")));
+                Assert.False(File.Exists(Path.Combine(target, "AlretixUpdater.exe")), "the updater must not copy itself");
+                Assert.Equal("1.0.0\t1.1.0\tהצליח", Sql("SELECT old_version, new_version, status FROM update_db.tbl_update_log WHERE store_name = '" + store + "'"));
+                WaitFor(() => File.Exists(Path.Combine(target, "started.txt")), "the new BrabeLor.exe was not started");
+            }
+            finally
+            {
+                // The stand-in keeps no rows or zip of the test's own.
+                Sql("DELETE FROM update_db.tbl_update_log WHERE store_name = '" + store + "'");
+                File.Delete(ServedZip);
+            }
         }
 
         [Fact]

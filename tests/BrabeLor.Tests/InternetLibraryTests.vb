@@ -12,7 +12,8 @@ Public Class InternetLibraryTests
 
     Public Sub New()
         TestServers.Start()
-        TestServers.Sql("DELETE FROM library_books.books; INSERT INTO library_books.books (book_name, actor, publisher, category, stype, date_published, isbn) VALUES " &
+        TestServers.SetAside("library_books.books")
+        TestServers.Sql("INSERT INTO library_books.books (book_name, actor, publisher, category, stype, date_published, isbn) VALUES " &
             "('הנסיך הקטן', 'אנטואן דה סנט אכזופרי', 'עם עובד', 'קלאסיקה', 'ספר', '1943', '9789651300001'), " &
             "('הקטן והגדול', 'לאה גולדברג', 'ספרית פועלים', 'ילדים', 'חוברת', '1960', '9789650700002'), " &
             "('דירה להשכיר', 'לאה גולדברג', 'ספרית פועלים', 'ילדים', 'ספר', '1959', '9789650700019')")
@@ -27,6 +28,7 @@ Public Class InternetLibraryTests
     Public Sub Dispose() Implements IDisposable.Dispose
         form.Close()
         form.Dispose()
+        TestServers.PutBack("library_books.books")
     End Sub
 
     ''' <summary>The titles in the catalogue grid, in its order.</summary>

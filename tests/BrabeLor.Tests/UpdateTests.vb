@@ -17,6 +17,18 @@ Public Module TestServers
         Return Run("mysql", "-N -B -e """ & statement & """")
     End Function
 
+    ''' <summary>
+    ''' Empties a table of the stand-in for a test's own rows; PutBack gives it back the rows it
+    ''' held, so that the program started after the tests sees what the server held before them.
+    ''' </summary>
+    Public Sub SetAside(table As String)
+        Sql("CREATE TABLE IF NOT EXISTS " & table & "_kept AS SELECT * FROM " & table & "; DELETE FROM " & table)
+    End Sub
+
+    Public Sub PutBack(table As String)
+        Sql("DELETE FROM " & table & "; INSERT INTO " & table & " SELECT * FROM " & table & "_kept; DROP TABLE " & table & "_kept")
+    End Sub
+
     Public Function Run(file As String, arguments As String) As String
         Dim info As New ProcessStartInfo(file, arguments) With {
             .UseShellExecute = False, .RedirectStandardOutput = True, .StandardOutputEncoding = Encoding.UTF8}
@@ -35,12 +47,18 @@ End Module
 ''' version: under the test runner it would be the runner's.
 ''' </summary>
 Public Class UpdateTests
+    Implements IDisposable
+
     Private Const Checking As String = "בודק אם קיימת גרסה חדשה..."
 
     Public Sub New()
         TestServers.Start()
         GetType(ProductInformation).GetField("ProductVersion").SetValue(Nothing, GetType(MDI).Assembly.GetCustomAttribute(Of AssemblyInformationalVersionAttribute)().InformationalVersion)
-        TestServers.Sql("DELETE FROM library_books.tbl_software")
+        TestServers.SetAside("library_books.tbl_software")
+    End Sub
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        TestServers.PutBack("library_books.tbl_software")
     End Sub
 
     Private Class CheckWindow
@@ -152,6 +170,8 @@ Public Class UpdateTests
                 End If
             Next
             Directory.Delete(TestFolder.PathOf("C:\Alretix"), True)
+            TestServers.Sql("DELETE FROM update_db.tbl_update_log WHERE store_name = 'ספריית גפן " & mark & "'")
+            IO.File.Delete("/srv/alretix-updates/latest.zip")
         End Try
     End Sub
 
