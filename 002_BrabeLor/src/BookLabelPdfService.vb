@@ -25,9 +25,10 @@ Public Class BookLabelPdfService
             20
         )
 
+        Using stream As New FileStream(options.OutputFilePath, FileMode.Create)
         Dim writer As PdfWriter = PdfWriter.GetInstance(
             document,
-            New FileStream(options.OutputFilePath, FileMode.Create)
+            stream
         )
 
         document.Open()
@@ -228,6 +229,7 @@ Public Class BookLabelPdfService
         Next
 
         document.Close()
+        End Using
 
     End Sub
 

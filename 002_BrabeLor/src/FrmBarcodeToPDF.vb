@@ -49,8 +49,9 @@ Public Class FrmBarcodeToPDF
 
             ' Bind the model/list like this:
             DataGridView1.AutoGenerateColumns = True
-            ' DataSource is assigned again after AutoGenerateColumns is set to True, so the
-            ' columns are generated even when BindGrid above left it False.
+            ' DataSource is cleared and assigned again after AutoGenerateColumns is set to True, so
+            ' the columns are generated even when BindGrid above left it False.
+            DataGridView1.DataSource = Nothing
             DataGridView1.DataSource = PrintItems                ' your List(Of LabelItem)
             DataGridView1.AutoSizeColumnsMode = DataGridViewAutoSizeColumnsMode.Fill
             DataGridView1.ReadOnly = True

@@ -13,7 +13,8 @@ Public Class StudentLabelPdfService
         ' The 20 pt margins do not affect the labels, because the canvas positions them in
         ' absolute page coordinates starting at x = 0.
         Dim doc As New Document(PageSize.A4, 20, 20, 20, 20)
-        Dim writer As PdfWriter = PdfWriter.GetInstance(doc, New FileStream(options.OutputFilePath, FileMode.Create))
+        Using stream As New FileStream(options.OutputFilePath, FileMode.Create)
+        Dim writer As PdfWriter = PdfWriter.GetInstance(doc, stream)
         doc.Open()
         ' Opens the viewer at the top of page 1 at 125% zoom.
         Dim destination As PdfDestination = New PdfDestination(PdfDestination.XYZ, 0, (doc.PageSize.Height), 1.25F)
@@ -147,5 +148,6 @@ Public Class StudentLabelPdfService
             Next
         Next
         doc.Close()
+        End Using
     End Sub
 End Class
