@@ -74,17 +74,7 @@ Public Class FrmCheckUpdate
             Return
         End Try
 
-        ' Under Mono, Application.Exit inside this window's modal loop ends only that loop, and
-        ' BrabeLor would go on running with no window: the window closes first, and the exit runs
-        ' from a timer tick once the main loop is back.
-        Dim exitTimer As New System.Windows.Forms.Timer() With {.Interval = 1}
-        AddHandler exitTimer.Tick,
-            Sub()
-                exitTimer.Stop()
-                Application.Exit()
-            End Sub
-        Close()
-        exitTimer.Start()
+        UiHelpers.CloseAndExitApplication(Me)
     End Sub
 
     Private Sub BtnClose_Click(sender As Object, e As EventArgs) Handles BtnClose.Click

@@ -65,6 +65,6 @@ Public Class FrmLogin
     End Sub
 
     Private Sub BtnEnd_Click(sender As Object, e As EventArgs) Handles BtnEnd.Click
-        Application.Exit()
+        UiHelpers.CloseAndExitApplication(Me)
     End Sub
 End Class

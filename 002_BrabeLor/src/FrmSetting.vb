@@ -121,9 +121,10 @@ Public Class FrmSetting
     End Sub
 
     Private Sub btnAddUser_Click(sender As Object, e As EventArgs) Handles btnAddUser.Click
-        Dim FrmAdd As New FrmAddEditUsers() With {.EDIT_USER = False}
-        FrmAdd.Lbl.Text = "משתמש חדש"
-        FrmAdd.ShowDialog()
+        Using FrmAdd As New FrmAddEditUsers() With {.EDIT_USER = False}
+            FrmAdd.Lbl.Text = "משתמש חדש"
+            FrmAdd.ShowDialog()
+        End Using
     End Sub
 
     Private Sub btnEditUser_Click(sender As Object, e As EventArgs) Handles btnEditUser.Click
@@ -131,10 +132,11 @@ Public Class FrmSetting
             UiHelpers.MSG("לא ניתן לערוך את המשתמש הנוכחי.", vbCritical)
             Exit Sub
         End If
-        Dim FrmAdd As New FrmAddEditUsers() With {.EDIT_USER = True}
-        FrmAdd.Lbl.Text = "עריכת משתמש"
-        FrmAdd.USERID = DTGrid1.CurrentRow.Cells(0).Value
-        FrmAdd.ShowDialog()
+        Using FrmAdd As New FrmAddEditUsers() With {.EDIT_USER = True}
+            FrmAdd.Lbl.Text = "עריכת משתמש"
+            FrmAdd.USERID = DTGrid1.CurrentRow.Cells(0).Value
+            FrmAdd.ShowDialog()
+        End Using
     End Sub
 
     Private Sub btnDeleteUser_Click(sender As Object, e As EventArgs) Handles btnDeleteUser.Click
@@ -215,10 +217,11 @@ Public Class FrmSetting
                     AppServices.DatabaseMigrations.ApplyPendingMigrations()
                     ' The restore ends with a modal login, and this handler continues only after
                     ' that form closes.
-                    Dim FrmLogin As New FrmLogin()
-                    FrmLogin.btnClose.Enabled = False
-                    FrmLogin.BtnEnd.Visible = True
-                    FrmLogin.ShowDialog()
+                    Using FrmLogin As New FrmLogin()
+                        FrmLogin.btnClose.Enabled = False
+                        FrmLogin.BtnEnd.Visible = True
+                        FrmLogin.ShowDialog()
+                    End Using
                 End If
             End If
         Catch ex As Exception

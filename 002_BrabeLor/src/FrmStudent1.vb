@@ -1116,9 +1116,10 @@ Public Class FrmStudent1
                 Exit Sub
             End If
 
-            Dim f As New FrmStudentToPdf()
-            f.StudentItems = GetSelectedStudentLabelItems()
-            f.ShowDialog()
+            Using f As New FrmStudentToPdf()
+                f.StudentItems = GetSelectedStudentLabelItems()
+                f.ShowDialog()
+            End Using
 
         Catch ex As Exception
 

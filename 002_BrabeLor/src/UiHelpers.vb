@@ -97,6 +97,22 @@ Public Module UiHelpers
     End Sub
 
     ''' <summary>
+    ''' Ends the program from a modal window. Under Mono, Application.Exit inside the window's modal
+    ''' loop ends only that loop, and BrabeLor would go on running with no window: the window closes
+    ''' first, and the exit runs from a timer tick once the main loop is back.
+    ''' </summary>
+    Public Sub CloseAndExitApplication(window As Form)
+        Dim exitTimer As New System.Windows.Forms.Timer() With {.Interval = 1}
+        AddHandler exitTimer.Tick,
+            Sub()
+                exitTimer.Stop()
+                Application.Exit()
+            End Sub
+        window.Close()
+        exitTimer.Start()
+    End Sub
+
+    ''' <summary>
     ''' Logging runs before the message box, because the box blocks until the user closes it.
     ''' </summary>
     Public Sub MSG(text As String, Optional iconType As MsgBoxStyle = MsgBoxStyle.Critical)

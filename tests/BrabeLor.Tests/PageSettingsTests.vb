@@ -59,7 +59,9 @@ Public Class PageSettingsTests
                   End Sub)
             page.btnAddUser.PerformClick()
             Assert.Equal({"נא לרשום סיסמה.", "הוספת המשתמש בוצעה בהצלחה."}, boxes.Texts)
+            Assert.True(dialog.Shown.IsDisposed)
         End Using
+        CollectClosedDialogs()
         Dim ruti = AppServices.UserData.Authenticate("רותי", "1234")
         Assert.True(ruti.CanRentBooks)
         Assert.False(ruti.CanReturnBooks)
@@ -76,7 +78,9 @@ Public Class PageSettingsTests
                   End Sub)
             page.btnAddUser.PerformClick()
             Assert.Equal("שם המשתמש כבר קיים במערכת.", boxes.Last)
+            Assert.True(dialog.Shown.IsDisposed)
         End Using
+        CollectClosedDialogs()
         page.DTGrid1.CurrentCell = page.DTGrid1.Rows(0).Cells(1)
         Using boxes As New MessageBoxes(),
               dialog As New WhenShown(Of FrmAddEditUsers)(
@@ -87,7 +91,9 @@ Public Class PageSettingsTests
                   End Sub)
             page.btnEditUser.PerformClick()
             Assert.Equal("העדכון בוצע בהצלחה.", boxes.Last)
+            Assert.True(dialog.Shown.IsDisposed)
         End Using
+        CollectClosedDialogs()
         Assert.True(AppServices.UserData.Authenticate("רותי", "1234").CanReturnBooks)
 
         Using boxes As New MessageBoxes(DialogResult.Yes)
@@ -124,9 +130,49 @@ Public Class PageSettingsTests
             page.btnRestore.PerformClick()
             Assert.True(login.Ran)
             Assert.Equal({"האם לשחזר את בסיס הנתונים?", "שחזור בסיס הנתונים בוצע בהצלחה."}, boxes.Texts)
+            Assert.True(login.Shown.IsDisposed)
         End Using
+        CollectClosedDialogs()
         Assert.NotNull(AppServices.StudentData.GetById(101))
         Assert.Null(AppServices.StudentData.GetById(102))
+    End Sub
+
+    ''' <summary>
+    ''' "סיום" on the login that ends a restore ends the program: the program's main loop
+    ''' (Application.Run) returns. A guard ends that loop after 20 s if the exit never reaches it.
+    ''' </summary>
+    <Fact>
+    Public Sub EndOnTheLoginAfterARestoreEndsTheProgram()
+        FreshStart()
+        If Directory.Exists(AppConfiguration.BackupDirectory) Then Directory.Delete(AppConfiguration.BackupDirectory, True)
+        Dim page = OpenSettings(Function(p) p.TabPage4)
+        Using boxes As New MessageBoxes()
+            page.btnBackup.PerformClick()
+        End Using
+        Dim backup = Directory.GetFiles(AppConfiguration.BackupDirectory, "*.mdb").Single()
+
+        Dim main = MDIHost
+        Dim guarded = False
+        Using boxes As New MessageBoxes(DialogResult.OK, DialogResult.OK),
+              answer As New FileDialogAnswer(backup),
+              login As New WhenShown(Of FrmLogin)(Sub(f) f.BtnEnd.PerformClick()),
+              start As New Timer() With {.Interval = 100},
+              guard As New Timer() With {.Interval = 20000}
+            AddHandler start.Tick, Sub()
+                                       start.Stop()
+                                       page.btnRestore.PerformClick()
+                                   End Sub
+            AddHandler guard.Tick, Sub()
+                                       guarded = True
+                                       Application.ExitThread()
+                                   End Sub
+            start.Start()
+            guard.Start()
+            Application.Run()
+            Assert.True(login.Ran)
+        End Using
+        Assert.False(guarded, "the program went on running")
+        Assert.True(main.IsDisposed)
     End Sub
 
     <Fact>

@@ -98,6 +98,17 @@ Public MustInherit Class PageTestBase
         Loop While Date.Now < stopAt
     End Sub
 
+    ''' <summary>
+    ''' Runs Mono's finalizers now, as its finalizer thread would some time later: a dialog left to
+    ''' them undisposed lays itself out again with a font already freed, and the process ends.
+    ''' </summary>
+    Protected Shared Sub CollectClosedDialogs()
+        GC.Collect()
+        GC.WaitForPendingFinalizers()
+        GC.Collect()
+        Application.DoEvents()
+    End Sub
+
     ''' <summary>Calls a form's private event handler, as its control's event would.</summary>
     Protected Shared Sub Raise(target As Object, handler As String, e As EventArgs)
         target.GetType().GetMethod(handler, BindingFlags.Instance Or BindingFlags.NonPublic Or BindingFlags.Public).Invoke(target, {target, e})
@@ -133,6 +144,13 @@ Public MustInherit Class PageTestBase
                 End Sub
             _timer.Start()
         End Sub
+
+        ''' <summary>The window the action ran on, to see whether the code disposed it.</summary>
+        Public ReadOnly Property Shown As T
+            Get
+                Return _shown
+            End Get
+        End Property
 
         Public Sub Dispose() Implements IDisposable.Dispose
             _timer.Stop()
