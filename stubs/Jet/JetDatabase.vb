@@ -15,6 +15,8 @@ Namespace Global.System.Data.OleDb
 
         Private Const PasswordTable As String = "MSysPassword"
         Private ReadOnly DatePattern As New Text.RegularExpressions.Regex("^\d{4}-\d{2}-\d{2} \d{2}:\d{2}:\d{2}$")
+        ' One creation at a time: the program's background queries can open a missing file at once.
+        Private ReadOnly CreationLock As New Object()
 
         ''' <summary>The parts of a Jet connection string the stand-in reads, by keyword.</summary>
         Friend Function ReadConnectionString(connectionString As String) As DbConnectionStringBuilder
@@ -27,11 +29,13 @@ Namespace Global.System.Data.OleDb
         End Function
 
         Friend Function Open(databasePath As String, password As String) As SqliteConnection
-            If Not File.Exists(databasePath) Then
-                Dim scriptPath As String = Path.ChangeExtension(databasePath, ".sql")
-                If Not File.Exists(scriptPath) Then Throw New FileNotFoundException("Could not find file '" & databasePath & "'.", databasePath)
-                CreateFromScript(databasePath, scriptPath, password)
-            End If
+            SyncLock CreationLock
+                If Not File.Exists(databasePath) Then
+                    Dim scriptPath As String = Path.ChangeExtension(databasePath, ".sql")
+                    If Not File.Exists(scriptPath) Then Throw New FileNotFoundException("Could not find file '" & databasePath & "'.", databasePath)
+                    CreateFromScript(databasePath, scriptPath, password)
+                End If
+            End SyncLock
 
             Dim connection As SqliteConnection = Connect(databasePath)
             Try

@@ -2,6 +2,25 @@ Imports System.IO
 Imports System.Reflection
 
 <Assembly: CollectionBehavior(DisableTestParallelization:=True)>
+<Assembly: FinalizersBeforeEachTest>
+
+''' <summary>
+''' Mono runs finalizers on a thread of their own. A Form, or the Fonts of a form, finalized there
+''' works on GDI+ while the test's thread does, which now and then corrupts libgdiplus's heap: the
+''' runner dies, or hangs in Mono's crash report. Before each test, the finalizers of what the tests
+''' before it left run while this thread waits.
+''' </summary>
+<AttributeUsage(AttributeTargets.Assembly)>
+Public NotInheritable Class FinalizersBeforeEachTestAttribute
+    Inherits Sdk.BeforeAfterTestAttribute
+
+    Public Overrides Sub Before(methodUnderTest As MethodInfo)
+        For pass = 1 To 2
+            GC.Collect()
+            GC.WaitForPendingFinalizers()
+        Next
+    End Sub
+End Class
 
 ''' <summary>
 ''' Answers the message boxes a test's code shows, so that no modal box hangs the run, and keeps
@@ -12,6 +31,7 @@ Public NotInheritable Class MessageBoxes
 
     Private ReadOnly _timer As New Timer() With {.Interval = 50}
     Private ReadOnly _answers As New Queue(Of DialogResult)()
+    Private ReadOnly _closed As New List(Of Form)()
     Public ReadOnly Texts As New List(Of String)()
 
     ''' <summary>Each box gets the next answer; when they run out, OK (or Yes).</summary>
@@ -31,6 +51,7 @@ Public NotInheritable Class MessageBoxes
             Dim answer = If(_answers.Count > 0, _answers.Dequeue(), DialogResult.OK)
             box.DialogResult = answer
             box.Close()
+            _closed.Add(box)
         Next
     End Sub
 
@@ -43,6 +64,11 @@ Public NotInheritable Class MessageBoxes
     Public Sub Dispose() Implements IDisposable.Dispose
         _timer.Stop()
         _timer.Dispose()
+        ' Mono's MessageBox.Show leaves its form undisposed, and its finalizer lays out the box's
+        ' owner on the finalizer thread: the boxes are disposed here, on the test's thread.
+        For Each box In _closed
+            box.Dispose()
+        Next
     End Sub
 End Class
 
