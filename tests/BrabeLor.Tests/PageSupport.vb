@@ -103,9 +103,7 @@ Public MustInherit Class PageTestBase
     ''' them undisposed lays itself out again with a font already freed, and the process ends.
     ''' </summary>
     Protected Shared Sub CollectClosedDialogs()
-        GC.Collect()
-        GC.WaitForPendingFinalizers()
-        GC.Collect()
+        FinalizersBeforeEachTestAttribute.RunFinalizers()
         Application.DoEvents()
     End Sub
 

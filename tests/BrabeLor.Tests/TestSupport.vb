@@ -15,6 +15,14 @@ Public NotInheritable Class FinalizersBeforeEachTestAttribute
     Inherits Sdk.BeforeAfterTestAttribute
 
     Public Overrides Sub Before(methodUnderTest As MethodInfo)
+        RunFinalizers()
+    End Sub
+
+    ''' <summary>
+    ''' Two passes: what the first pass's finalizers let go of is finalized in the second, while
+    ''' this thread still waits.
+    ''' </summary>
+    Public Shared Sub RunFinalizers()
         For pass = 1 To 2
             GC.Collect()
             GC.WaitForPendingFinalizers()
