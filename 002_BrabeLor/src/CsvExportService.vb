@@ -27,7 +27,7 @@ Public Class CsvExportService
                 ' UTF8Encoding(True) writes a byte-order mark, which lets Excel recognise the file
                 ' as UTF-8 and show the Hebrew text.
                 File.WriteAllText(dialog.FileName, content.ToString(), New UTF8Encoding(True))
-                UiHelpers.MSG("הקובץ נשמר בהצלחה!", MsgBoxStyle.Critical)
+                UiHelpers.MSG("הקובץ נשמר בהצלחה!", MsgBoxStyle.Information)
             Catch ex As UnauthorizedAccessException
                 UiHelpers.MSG("אין הרשאות כתיבה לנתיב שנבחר.", MsgBoxStyle.Critical)
             Catch ex As IOException
