@@ -424,6 +424,7 @@ Public Class FrmAddEditBooks
             End If
             AppServices.SettingsIni.Write("Settings", "AutoBookNumber", ChAutoNumber.Checked.ToString())
         Catch ex As Exception
+            UiHelpers.MSG(ex.Message, MsgBoxStyle.Critical)
         End Try
     End Sub
 
