@@ -26,9 +26,9 @@ Public Class FrmBarcodeToPDF
 
             UpdateCounters()
 
-            ' A stored copy count outside 1..5 throws here, and the outer Catch then skips
-            ' everything below, including the saved settings and the grid binding.
-            NumericUpDownCopies.Value = AppServices.LibraryOptions.StickerCopies
+            ' A stored copy count outside Minimum..Maximum is clamped into the range, so the
+            ' saved settings and the grid binding below still load.
+            NumericUpDownCopies.Value = Math.Max(NumericUpDownCopies.Minimum, Math.Min(NumericUpDownCopies.Maximum, CDec(AppServices.LibraryOptions.StickerCopies)))
 
             Dim settings = AppServices.PdfSettings.LoadBookSettings(NumericUpDown1.Minimum)
             selectedColor = settings.HighlightColor

@@ -81,6 +81,20 @@ Public Class LabelPdfTests
         Assert.Equal({"5120", "מלחמת העולמות", "וולס", "מדף 4", "ספריית הגפן"}, queued(1))
     End Sub
 
+    ''' <summary>A copy count stored above the dialog's range still lists the queue, at the most copies.</summary>
+    <Fact>
+    Public Sub ACopyCountBeyondTheRangeStillListsTheQueue()
+        AppServices.LibraryOptions.StickerCopies = 9
+        AppServices.BarcodeQueue.Add(New LabelItem With {.קוד_כותר = "2047", .כותר = "הארי פוטר", .סופר = "רולינג", .מיקום = "מדף 12"})
+        Using boxes As New MessageBoxes(), form As New FrmBarcodeToPDF()
+            form.Show()
+            Assert.Empty(boxes.Texts)
+            Assert.Equal({"2047"}, QueueShown(form))
+            Assert.Equal(form.NumericUpDownCopies.Maximum, form.NumericUpDownCopies.Value)
+            form.Close()
+        End Using
+    End Sub
+
     Private Shared Function QueueShown(form As FrmBarcodeToPDF) As String()
         Return form.DataGridView1.Rows.Cast(Of DataGridViewRow)().Select(Function(row) CStr(row.Cells("קוד_כותר").Value)).ToArray()
     End Function
