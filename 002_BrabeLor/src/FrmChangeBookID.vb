@@ -22,6 +22,11 @@ Public Class FrmChangeBookID
                 TxtId.Select()
             End If
         Catch ex As Exception
+            MessageBox.Show("שגיאה ביצירת קוד כותר אוטומטי:" & vbNewLine &
+                       ex.Message, "שגיאה",
+                       MessageBoxButtons.OK, MessageBoxIcon.Error, MessageBoxDefaultButton.Button1,
+                       MessageBoxOptions.RightAlign Or MessageBoxOptions.RtlReading)
+            ChAutoNumber.Checked = False
         End Try
     End Sub
 
