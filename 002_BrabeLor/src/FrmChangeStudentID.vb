@@ -78,11 +78,11 @@ Public Class FrmChangeStudentID
 
     Private Sub TxtId_TextChanged(ByVal sender As Object, ByVal e As EventArgs) Handles TxtId.TextChanged
         ' מחיקת כל מה שלא מספרים אם בהעתקה ע"י קליק ימני 
-        Dim cursorPos As Integer = TxtId.SelectionStart
+        Dim cursorPos As Integer = TxtId.Text.Take(TxtId.SelectionStart).Count(Function(c) Char.IsDigit(c))
         ' Ctrl+V and right-click paste bypass KeyPress, so pasted non-digits are stripped here;
         ' this assignment raises TextChanged again, which then finds only digits.
         TxtId.Text = New String(TxtId.Text.Where(Function(c) Char.IsDigit(c)).ToArray())
-        TxtId.SelectionStart = TxtId.Text.Length ' מחזיר את המיקום האחרון של המקשה
+        TxtId.SelectionStart = cursorPos ' מחזיר את המיקום האחרון של המקשה
     End Sub
 
 
@@ -98,6 +98,8 @@ Public Class FrmChangeStudentID
 
             End If
         Catch ex As Exception
+            MessageBox.Show("שגיאה בקבלת קוד תלמיד פנוי:" & vbCrLf & ex.Message, "שגיאה", MessageBoxButtons.OK, MessageBoxIcon.Error, MessageBoxDefaultButton.Button1, MessageBoxOptions.RightAlign Or MessageBoxOptions.RtlReading)
+            ChAutoNumber.Checked = False
         End Try
     End Sub
 
