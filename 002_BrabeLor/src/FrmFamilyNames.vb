@@ -372,9 +372,11 @@ Public Class FrmFamilyNames
             ' Nothing is filtered before a field has been chosen and the table loaded.
             If dt Is Nothing OrElse dt.Rows.Count = 0 Then Exit Sub
 
-            Dim dv As New DataView(dt)
+            Dim dv As DataView = dt.DefaultView
 
-            If Not String.IsNullOrWhiteSpace(searchText) Then
+            If String.IsNullOrWhiteSpace(searchText) Then
+                dv.RowFilter = ""
+            Else
                 ' Doubling single quotes keeps the text inside the RowFilter literal, and the
                 ' trailing % makes this a starts-with match. A pattern RowFilter rejects throws
                 ' and is swallowed, leaving the grid as it was.
@@ -393,7 +395,13 @@ Public Class FrmFamilyNames
                 End Select
             End If
 
-            DTGrid.DataSource = dv
+            Dim badRowsColumn = If(firstlast, "שם_משפחה", "שם_פרטי")
+            For Each row As DataGridViewRow In DTGrid.Rows
+                If row.IsNewRow Then Continue For
+                Dim wordCount As Integer = row.Cells(badRowsColumn).Value.ToString().Split(New Char() {" "c}, StringSplitOptions.RemoveEmptyEntries).Length
+                row.DefaultCellStyle.BackColor = If(wordCount >= 3, Color.LightCoral, Color.White)
+                row.Height = 30
+            Next
             DTGrid.ClearSelection()
 
         Catch ex As Exception

@@ -17,6 +17,7 @@ Public Class PageFamilyNamesTests
         If File.Exists(listFile) Then File.Delete(listFile)
         Dim page = OpenPage(Of FrmStudent1)(Sub(m) m.BtnStudents.PerformClick())
         Dim boxTexts As New List(Of String)
+        Dim searched As (Integer, Boolean)
 
         Using boxes As New MessageBoxes(DialogResult.OK, DialogResult.OK, DialogResult.Yes),
               dialog As New WhenShown(Of FrmFamilyNames)(
@@ -27,6 +28,10 @@ Public Class PageFamilyNamesTests
                       ' Splitting before a field is chosen is refused.
                       f.BtnSeparate.PerformClick()
                       f.ComboField.SelectedIndex = 0
+                      ' The search filters the rows and keeps the grid's columns: the id stays hidden.
+                      f.TxtSearch.Text = "נועה"
+                      searched = (f.DTGrid.Rows.Count, f.DTGrid.Columns("customer_id").Visible)
+                      f.TxtSearch.Text = ""
                       f.RadioPrivateFirst.Checked = True
                       f.btnSelectAll.PerformClick()
                       f.BtnSeparate.PerformClick()
@@ -39,6 +44,7 @@ Public Class PageFamilyNamesTests
 
         Assert.Equal({"הרשימה נשמרה בהצלחה!", "נא לבחור שם פרטי או שם משפחה"}, boxTexts.Take(2))
         Assert.Equal("העדכון בוצע בהצלחה", boxTexts.Last)
+        Assert.Equal((1, False), searched)
         Assert.Equal({"בן דוד"}, File.ReadAllLines(listFile).Where(Function(l) l <> ""))
         Dim yosef = AppServices.StudentData.GetById(101)
         Assert.Equal(("בן דוד", "יוסף"), (yosef.LastName, yosef.FirstName))
