@@ -1,3 +1,4 @@
+Imports System.Text.RegularExpressions
 Imports System.Threading
 Imports BrabeLor.AppServices
 
@@ -286,6 +287,8 @@ Public Class FrmInternetLibrary
             ' Doubling single quotes keeps them inside the RowFilter string literal. For example,
             ' O'Brien becomes 'O''Brien'.
             searchTerm = searchTerm.Replace("'", "''")
+            ' Wildcard and bracket characters are wrapped in brackets so LIKE matches them as text.
+            searchTerm = Regex.Replace(searchTerm, "[\[\]*%]", "[$0]")
             Dim searchType As String = CmbSearchType.SelectedItem.ToString()
             ' The default is a contains match. For example, the text abc gives the pattern %abc%,
             ' and "from start" gives abc%.
@@ -572,7 +575,7 @@ Public Class FrmInternetLibrary
             DGImportList.EndEdit()
 
             ' Loop through all rows in the import table
-            For Each row As DataRow In importTable.Rows
+            For Each row As DataRow In importTable.Rows.Cast(Of DataRow)().ToList()
 
                 ' Get values from the data source directly
                 Dim bookName As String = row("book_name").ToString().Trim()
@@ -615,6 +618,7 @@ Public Class FrmInternetLibrary
                 ' The label carries the same id that was just inserted, so the printed barcode
                 ' matches the new local record.
                 BarcodeQueue.Add(barcodeLabel)
+                importTable.Rows.Remove(row)
 
                 ' An id of 0 means the row had no catalogue id, so it is left out of the counter
                 ' update.
@@ -627,7 +631,7 @@ Public Class FrmInternetLibrary
 
             ' This is called once, after every row has been inserted. If an insert throws, the
             ' loop stops and rows already inserted stay in the database. Counters are then not
-            ' updated and the list is not cleared.
+            ' updated and only the rows not yet inserted remain in the list.
             InternetLibraryData.UpdateBookCounters(importedSourceIds)
 
             ' Clear import table

@@ -104,6 +104,11 @@ Public Class InternetLibraryTests
         Assert.Equal({flat}, Search("all", False, "דירה"))
         Assert.Equal({flat}, Search("smart", False, "להשכיר"))
         Assert.Equal(prince, Search("smart", False, "הנסיך הקתן").FirstOrDefault())
+        ' Wildcard and bracket characters in the text are matched as text.
+        Using boxes As New MessageBoxes()
+            Assert.Empty(Search("book_name", False, "ה*ק[ט]"))
+            Assert.Empty(boxes.Texts)
+        End Using
     End Sub
 
     <Fact>
