@@ -192,6 +192,7 @@ Public Class FrmRent
                         Me.TxtBook.SelectAll()
                         Exit Sub
                     End If
+                    LoadStudentRentData()
                 Else
                     Me.TxtBook.Select()
                     Me.TxtBook.SelectAll()

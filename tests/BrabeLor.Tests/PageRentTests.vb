@@ -68,6 +68,32 @@ Public Class PageRentTests
         Assert.Equal(1, page.DTGrid1.Rows.Count)
     End Sub
 
+    ''' <summary>
+    ''' A title the student has out is returned with "yes" and leaves the loans grid, so it no
+    ''' longer counts towards the limit.
+    ''' </summary>
+    <Fact>
+    Public Sub ATitleOutOnLoanIsReturnedBeforeItGoesInTheBasket()
+        FreshStart()
+        AddStudent(101, "נועה", "לוי", limit:=2)
+        AddBook("5001", "הנסיך הקטן")
+        AddBook("5002", "חיות בסוואנה")
+        Lend(101, "5001")
+        Dim page = OpenRent()
+        page.TxtStudent.Text = "101"
+
+        Using boxes As New MessageBoxes(DialogResult.Yes, DialogResult.Yes)
+            page.TxtBook.Text = "5001"
+            page.BtnAdd.PerformClick()
+            Assert.Equal("כותר זה מושאל, האם ברצונך לבצע החזרה של כותר זה?", boxes.Last)
+            Assert.Equal(0, page.DTGrid2.Rows.Count)
+            page.TxtBook.Text = "5002"
+            page.BtnAdd.PerformClick()
+        End Using
+        Assert.Equal(2, page.DTGrid1.Rows.Count)
+        Assert.True(AppServices.BookData.GetById("5001").IsInStore)
+    End Sub
+
     <Fact>
     Public Sub EmptyBasketAndExpiredSubscriptionLendNothing()
         FreshStart()
