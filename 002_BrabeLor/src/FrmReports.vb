@@ -907,8 +907,6 @@ Partial Public Class FrmReports
             phoneNumber = phoneNumber.Substring(1)
         End If
 
-        phoneNumber = "+972" & phoneNumber
-
         If Not phoneNumber.StartsWith("+972") Then
             phoneNumber = "+972" & phoneNumber
         End If
@@ -947,13 +945,14 @@ Partial Public Class FrmReports
                 Exit Sub
             End If
 
-            Dim editFrm As New FrmAddEditStudents
-            editFrm.StudentId = studentId
-            editFrm.Edit_Student = 1
-            ' ShowDialog blocks until the dialog closes, so the wait cursor is cleared from the
-            ' dialog's Shown event. Finally clears it again afterwards.
-            AddHandler editFrm.Shown, AddressOf EditDialog_Shown
-            editFrm.ShowDialog()
+            Using editFrm As New FrmAddEditStudents
+                editFrm.StudentId = studentId
+                editFrm.Edit_Student = 1
+                ' ShowDialog blocks until the dialog closes, so the wait cursor is cleared from the
+                ' dialog's Shown event. Finally clears it again afterwards.
+                AddHandler editFrm.Shown, AddressOf EditDialog_Shown
+                editFrm.ShowDialog()
+            End Using
 
         Catch ex As Exception
             ' Do nothing
@@ -996,11 +995,12 @@ Partial Public Class FrmReports
                 Exit Sub
             End If
 
-            Dim editFrm As New FrmAddEditBooks
-            editFrm.BookId = selectedBook
-            editFrm.EDIT_BOOK = 1
-            AddHandler editFrm.Shown, AddressOf EditDialog_Shown
-            editFrm.ShowDialog()
+            Using editFrm As New FrmAddEditBooks
+                editFrm.BookId = selectedBook
+                editFrm.EDIT_BOOK = 1
+                AddHandler editFrm.Shown, AddressOf EditDialog_Shown
+                editFrm.ShowDialog()
+            End Using
 
         Catch ex As Exception
             ' Do nothing

@@ -90,6 +90,14 @@ Public Class PageReportsTests
         Raise(page, "DgReports_CellMouseUp", New DataGridViewCellMouseEventArgs(0, 0, 5, 5, New MouseEventArgs(MouseButtons.Left, 1, 5, 5, 0)))
         Assert.Equal("+972547654321", page.LblTo.Text)
         Assert.NotNull(page.PicWhatsup.Image)
+
+        ' A mobile stored with the country code keeps one prefix.
+        AddStudent(103, "רון", "כהן", mobile:="+972501112222")
+        AddBook("5004", "הארנב", rentDays:=14)
+        Lend(103, "5004", 20)
+        Search(page, "שם_התלמיד", "רון", "תאריך_השאלה", "", daysFrom:=30, daysTo:=10)
+        Raise(page, "DgReports_CellMouseUp", New DataGridViewCellMouseEventArgs(0, 0, 5, 5, New MouseEventArgs(MouseButtons.Left, 1, 5, 5, 0)))
+        Assert.Equal("+972501112222", page.LblTo.Text)
     End Sub
 
     <Fact>
