@@ -18,6 +18,7 @@ Public Class FrmReturnBooks
             ChRentMsg.CheckState = AppServices.LibraryOptions.RentMessage
 
         Catch ex As Exception
+            MSG(ex.Message, MsgBoxStyle.Critical)
         Finally
             ' Reset in Finally so the checkbox still saves user changes if loading fails partway.
             _isLoadingOptions = False
