@@ -218,7 +218,7 @@ Public Class HebrewSmartSearchService
         For Each word In words
             If word.Length < 4 Then Continue For
             Dim wordSkeleton = CreateSpellingSkeleton(word)
-            If wordSkeleton.Length = 0 Then Continue For
+            If wordSkeleton.Length < 3 Then Continue For
             ' Containment is checked in both directions, so either side may carry extra letters.
             If wordSkeleton = tokenSkeleton OrElse wordSkeleton.Contains(tokenSkeleton) OrElse tokenSkeleton.Contains(wordSkeleton) Then Return True
         Next
