@@ -14,7 +14,7 @@ Public Class InfoRepository
     Public Function GetWeeklyRentals() As List(Of InfoChartPoint)
         ' Rows are grouped by week number alone, so the same week from different years is merged
         ' into one point.
-        Return LoadPoints("SELECT Format(date_rent, 'ww') AS WeekNum, COUNT(*) AS Total FROM Rents GROUP BY Format(date_rent, 'ww') ORDER BY Format(date_rent, 'ww')", "WeekNum", "Total")
+        Return LoadPoints("SELECT Format(date_rent, 'ww') AS WeekNum, COUNT(*) AS Total FROM Rents GROUP BY Format(date_rent, 'ww') ORDER BY MIN(DatePart('ww', date_rent))", "WeekNum", "Total")
     End Function
 
     Public Function GetMonthlyRentals() As List(Of InfoChartPoint)

@@ -5,9 +5,9 @@ Namespace Global.System.Data.OleDb
 
     ''' <summary>
     ''' Rewrites one Jet statement for SQLite. Only the Jet forms the program sends are known here:
-    ''' the functions IIf, IsNull, Val, CStr, Format, Year, Month, Date, DateAdd, DateDiff, MID and
-    ''' LEFT, the &amp; operator (NULL as ''), TOP n, [Table.Field], UPDATE … INNER JOIN … SET,
-    ''' Jet column types in CREATE/ALTER TABLE, and a base table's name before a view's column.
+    ''' the functions IIf, IsNull, Val, CStr, Format, Year, Month, Date, DateAdd, DateDiff, DatePart,
+    ''' MID and LEFT, the &amp; operator (NULL as ''), TOP n, [Table.Field], UPDATE … INNER JOIN …
+    ''' SET, Jet column types in CREATE/ALTER TABLE, and a base table's name before a view's column.
     ''' </summary>
     Friend Module JetSql
 
@@ -383,6 +383,9 @@ Namespace Global.System.Data.OleDb
                             Return "CAST((CAST(strftime('%j', " & a(0) & ") AS INTEGER) - 1 + CAST(strftime('%w', " & a(0) & ", 'start of year') AS INTEGER)) / 7 + 1 AS TEXT)"
                     End Select
                     Throw New NotSupportedException("Format " & a(1))
+                Case "DATEPART"
+                    ' Only the week of the year is asked for: Format's 'ww' as a number.
+                    Return "CAST(" & CallFunction("FORMAT", New List(Of String) From {a(1), a(0)}) & " AS INTEGER)"
                 Case "TRIM"
                     ' Jet compares text without regard to case, trimmed or not.
                     Return "(trim(" & a(0) & ") COLLATE NOCASE)"

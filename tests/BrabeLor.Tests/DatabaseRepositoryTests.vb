@@ -136,6 +136,12 @@ Public Class DatabaseRepositoryTests
         Dim jan1 As New Date(Date.Today.Year, 1, 1)
         Dim expectedWeek As Integer = (3 + CInt(jan1.DayOfWeek)) \ 7 + 1
         Assert.Contains(AppServices.InfoData.GetWeeklyRentals(), Function(p) p.Label = expectedWeek.ToString())
+        ' Weeks come in number order: week 12 or 13 after week 3 or 4.
+        AddBook("1002", "חסמבה", "7")
+        AppServices.RentData.RentBooks(1, {"1001"}, "מנהל", New Date(Date.Today.Year, 3, 20))
+        AppServices.RentData.RentBooks(1, {"1002"}, "מנהל", New Date(Date.Today.Year, 1, 20))
+        Dim weeks = AppServices.InfoData.GetWeeklyRentals().Select(Function(p) CInt(p.Label)).ToList()
+        Assert.Equal(weeks.OrderBy(Function(w) w), weeks)
         Assert.Contains(AppServices.InfoData.GetMonthlyRentals(), Function(p) p.Label = Date.Today.ToString("yyyy-MM"))
     End Sub
 
