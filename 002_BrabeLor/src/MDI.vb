@@ -143,6 +143,8 @@ Public Class MDI
             FrmStudent1.WindowState = FormWindowState.Maximized
 
         Catch ex As Exception
+            ClearActiveNavigationButton()
+            MSG(ex.Message, MsgBoxStyle.Critical)
 
         End Try
     End Sub
@@ -167,6 +169,8 @@ Public Class MDI
             FrmBooks1.WindowState = FormWindowState.Maximized
 
         Catch ex As Exception
+            ClearActiveNavigationButton()
+            MSG(ex.Message, MsgBoxStyle.Critical)
 
         End Try
     End Sub
@@ -186,6 +190,8 @@ Public Class MDI
             FrmRent.WindowState = FormWindowState.Maximized
 
         Catch ex As Exception
+            ClearActiveNavigationButton()
+            MSG(ex.Message, MsgBoxStyle.Critical)
 
         End Try
     End Sub
@@ -212,6 +218,8 @@ Public Class MDI
 
 
         Catch ex As Exception
+            ClearActiveNavigationButton()
+            MSG(ex.Message, MsgBoxStyle.Critical)
 
         End Try
     End Sub
