@@ -60,10 +60,10 @@ Public Class PdfSettingsService
 
         Dim parsed As Decimal = defaultValue
 
-        Decimal.TryParse(
+        If Not Decimal.TryParse(
             numericValue,
             parsed
-            )
+            ) Then parsed = defaultValue
 
         Return parsed
 
