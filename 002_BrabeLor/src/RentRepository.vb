@@ -27,7 +27,7 @@ Public Class RentRepository
       "Rents.executed_by AS [הושאל_עי] " &
       "FROM Rents INNER JOIN Movies ON Rents.movie_id = Movies.movie_id " &
       "WHERE Rents.customer_id = ? AND Rents.date_return IS NULL " &
-      "ORDER BY Rents.date_return ASC",
+      "ORDER BY Rents.date_rent ASC",
       studentId)
   End Function
 
