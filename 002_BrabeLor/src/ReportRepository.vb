@@ -259,7 +259,7 @@ Public Class ReportRepository
         AddLatePrintCondition(conditions, parameters, sortField, search1, dateFrom, dateTo)
 
         If Not String.Equals(field2, field1, StringComparison.OrdinalIgnoreCase) Then
-            AddLatePrintCondition(conditions, parameters, field2, search2, dateFrom, dateTo)
+            AddLatePrintCondition(conditions, parameters, If(String.Equals(field2, "Customers.sname & ' ' & Customers.fname", StringComparison.OrdinalIgnoreCase), "fullname", field2), search2, dateFrom, dateTo)
         End If
 
         Dim sql As String =
@@ -454,7 +454,7 @@ Public Class ReportRepository
         ' For example, "12" gives Total = 12, while "1a" gives LIKE '%1a%'.
         If fieldName = "Total" AndAlso IsNumeric(searchValue) Then
             conditions.Add("Total = ?")
-            parameters.Add(CInt(searchValue))
+            parameters.Add(CDbl(searchValue))
         Else
             conditions.Add($"{fieldName} LIKE ?")
             parameters.Add($"%{searchValue}%")
