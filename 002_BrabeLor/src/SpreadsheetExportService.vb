@@ -28,7 +28,7 @@ Public Class SpreadsheetExportService
 
             Try
                 ExportToFile(dialog.FileName, grid)
-                UiHelpers.MSG("הקובץ נשמר בהצלחה!", MsgBoxStyle.Critical)
+                UiHelpers.MSG("הקובץ נשמר בהצלחה!", MsgBoxStyle.Information)
             Catch ex As UnauthorizedAccessException
                 UiHelpers.MSG("אין הרשאות כתיבה לנתיב שנבחר.", MsgBoxStyle.Critical)
             Catch e As IOException
