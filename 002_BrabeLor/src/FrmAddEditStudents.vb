@@ -316,6 +316,7 @@ Public Class FrmAddEditStudents
             End If
             AppServices.SettingsIni.Write("Settings", "AutoStudentNumber", ChAutoNumber.Checked.ToString())
         Catch ex As Exception
+            UiHelpers.MSG(ex.Message, MsgBoxStyle.Critical)
         End Try
     End Sub
 
