@@ -250,12 +250,13 @@ Public Class FrmRent
                 Exit Sub
             End If
 
-            Dim frm As New FrmAddEditStudents
-            ' The edit button is visible only while a student is loaded, but the guard covers a
-            ' direct call.
-            frm.StudentId = _currentStudent.StudentId
-            frm.Edit_Student = 1
-            frm.ShowDialog()
+            Using frm As New FrmAddEditStudents
+                ' The edit button is visible only while a student is loaded, but the guard covers a
+                ' direct call.
+                frm.StudentId = _currentStudent.StudentId
+                frm.Edit_Student = 1
+                frm.ShowDialog()
+            End Using
 
         Catch ex As Exception
         End Try

@@ -515,14 +515,15 @@ Public Class FrmStudent1
             End If
 
             SetStudentEditOpeningCursor(True)
-            Dim a As New FrmAddEditStudents()
-            ' Edit_Student is 0 here for a new student, 1 for one student by StudentId, and 2 for
-            ' several by SelectedStudentIds.
-            a.Edit_Student = 0
-            ' ShowDialog blocks until the dialog closes, so the Shown handler clears the wait
-            ' cursor once the dialog is on screen. The Finally block clears it if showing fails.
-            AddHandler a.Shown, AddressOf StudentEditForm_Shown
-            a.ShowDialog()
+            Using a As New FrmAddEditStudents()
+                ' Edit_Student is 0 here for a new student, 1 for one student by StudentId, and 2 for
+                ' several by SelectedStudentIds.
+                a.Edit_Student = 0
+                ' ShowDialog blocks until the dialog closes, so the Shown handler clears the wait
+                ' cursor once the dialog is on screen. The Finally block clears it if showing fails.
+                AddHandler a.Shown, AddressOf StudentEditForm_Shown
+                a.ShowDialog()
+            End Using
         Catch ex As Exception
             UiHelpers.MSG(ex.Message, MsgBoxStyle.Critical)
         Finally
