@@ -377,10 +377,10 @@ Public Class FrmFamilyNames
             If String.IsNullOrWhiteSpace(searchText) Then
                 dv.RowFilter = ""
             Else
-                ' Doubling single quotes keeps the text inside the RowFilter literal, and the
-                ' trailing % makes this a starts-with match. A pattern RowFilter rejects throws
-                ' and is swallowed, leaving the grid as it was.
-                Dim searchPattern As String = searchText.Replace("'", "''")
+                ' Doubling single quotes keeps the text inside the RowFilter literal, wildcard and
+                ' bracket characters are wrapped in brackets so LIKE matches them as text, and the
+                ' trailing % makes this a starts-with match.
+                Dim searchPattern As String = System.Text.RegularExpressions.Regex.Replace(searchText.Replace("'", "''"), "[\[\]*%]", "[$0]")
 
                 Select Case ComboField.SelectedIndex
                     Case -1
