@@ -1,5 +1,5 @@
 ''' <summary>
-''' The start (issue 5): signing in through FrmLogin as the program does (the main form, MDI's
+''' The start: signing in through FrmLogin as the program does (the main form, MDI's
 ''' "החלפת משתמש" and the end of a restore), the rights the session then gives MDI's pages, the
 ''' About box, and the students page's keys for a user who is not an administrator.
 ''' </summary>
