@@ -81,6 +81,13 @@ Public Class FrmFamilyNames
 
         End With
 
+        ColorLongNameRows(isFirstName)
+    End Sub
+
+    ''' <summary>
+    ''' Row styles are lost whenever the grid rebuilds its rows, on a new table or a new filter.
+    ''' </summary>
+    Private Sub ColorLongNameRows(isFirstName As Boolean)
         Dim badRowsColumn = If(isFirstName, "שם_משפחה", "שם_פרטי")
         For Each row As DataGridViewRow In DTGrid.Rows
             If row.IsNewRow Then Continue For
@@ -395,13 +402,7 @@ Public Class FrmFamilyNames
                 End Select
             End If
 
-            Dim badRowsColumn = If(firstlast, "שם_משפחה", "שם_פרטי")
-            For Each row As DataGridViewRow In DTGrid.Rows
-                If row.IsNewRow Then Continue For
-                Dim wordCount As Integer = row.Cells(badRowsColumn).Value.ToString().Split(New Char() {" "c}, StringSplitOptions.RemoveEmptyEntries).Length
-                row.DefaultCellStyle.BackColor = If(wordCount >= 3, Color.LightCoral, Color.White)
-                row.Height = 30
-            Next
+            ColorLongNameRows(firstlast)
             DTGrid.ClearSelection()
 
         Catch ex As Exception
