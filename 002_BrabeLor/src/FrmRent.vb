@@ -399,6 +399,13 @@ Public Class FrmRent
         Me.Close()
     End Sub
 
+    Protected Overrides Function ProcessCmdKey(ByRef msg As Message, keyData As Keys) As Boolean
+        ' Delete in a code box erases a character there. Only elsewhere does it reach the menus'
+        ' Delete shortcut, which removes the current basket row.
+        If keyData = Keys.Delete AndAlso TypeOf ActiveControl Is TextBox Then Return False
+        Return MyBase.ProcessCmdKey(msg, keyData)
+    End Function
+
     Private Sub FrmRent_KeyDown(sender As Object, e As KeyEventArgs) Handles Me.KeyDown
         ' KeyPreview is on, so Ctrl+S saves from any control on the form.
         If e.Control = True AndAlso e.KeyCode = Keys.S Then

@@ -66,6 +66,12 @@ Public Class PageRentTests
         page.DTGrid1.CurrentCell = page.DTGrid1.Rows(1).Cells(0)
         page.ToolStripMenuItem2.PerformClick()
         Assert.Equal(1, page.DTGrid1.Rows.Count)
+        ' Delete typed in the title code box (a WM_KEYDOWN, as the message loop offers it) is left
+        ' to the box.
+        page.TxtBook.Focus()
+        Dim deleteKey = Message.Create(page.TxtBook.Handle, &H100, New IntPtr(Keys.Delete), IntPtr.Zero)
+        Assert.False(page.TxtBook.PreProcessMessage(deleteKey))
+        Assert.Equal(1, page.DTGrid1.Rows.Count)
     End Sub
 
     ''' <summary>
