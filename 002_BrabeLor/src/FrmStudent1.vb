@@ -1223,7 +1223,7 @@ Public Class FrmStudent1
             End If
 
         Catch ex As Exception
-
+            UiHelpers.MSG(ex.Message, MsgBoxStyle.Critical)
         Finally
             Cursor = Cursors.Default
         End Try
