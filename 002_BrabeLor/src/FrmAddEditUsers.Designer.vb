@@ -69,6 +69,7 @@ Partial Class FrmAddEditUsers
         Me.TxtUserPassword.Location = New System.Drawing.Point(152, 148)
         Me.TxtUserPassword.MaxLength = 20
         Me.TxtUserPassword.Name = "TxtUserPassword"
+        Me.TxtUserPassword.PasswordChar = Global.Microsoft.VisualBasic.ChrW(42)
         Me.TxtUserPassword.Size = New System.Drawing.Size(129, 26)
         Me.TxtUserPassword.TabIndex = 11
         '

@@ -86,6 +86,7 @@ Public Class PageSettingsTests
               dialog As New WhenShown(Of FrmAddEditUsers)(
                   Sub(f)
                       Assert.Equal("רותי", f.TxtUserName.Text)
+                      Assert.Equal("*"c, f.TxtUserPassword.PasswordChar)
                       f.ChAdmin.Checked = True
                       f.btnSave.PerformClick()
                   End Sub)
